@@ -1,0 +1,47 @@
+Imports System.IO
+Imports System.Windows.Forms
+Imports System
+Imports System.Web
+Public Class clsFSSearch
+    Public colRecursiveSearchResults As New Collection
+    Public iFoldersProcessed As Integer
+    Public iFilesFoundCnt As Integer
+    ''' <summary>
+    ''' Matches build up in colRecursiveSearchResults, which this method never clears, so results
+    ''' from earlier searches stay.
+    ''' </summary>
+    Public Function RecursiveSearch(ByVal arrFileTypes() As String, ByVal origDir As String, ByVal booTopLevel As Boolean) As Collection
+        Dim objFolder As DirectoryInfo
+        Dim GetSubfolders() As DirectoryInfo
+        Dim GetFiles() As FileInfo
+        Dim subfolder As DirectoryInfo
+        Dim AFile As FileInfo
+        Dim i As Int32
+        Dim colFiles As Collection = Nothing
+
+        ' Only the top-level call lets the UI process messages.
+        If booTopLevel Then System.Windows.Forms.Application.DoEvents()
+        objFolder = New DirectoryInfo(origDir)
+        GetFiles = objFolder.GetFiles
+        GetSubfolders = objFolder.GetDirectories
+        ' Subfolders are searched before this folder's own files, so deeper files come first.
+        For Each subfolder In GetSubfolders
+            RecursiveSearch(arrFileTypes, subfolder.FullName, False)
+            iFoldersProcessed = iFoldersProcessed + 1
+        Next
+        For Each AFile In GetFiles
+            For i = 0 To arrFileTypes.Length - 1
+                ' Extensions include the leading dot, so types look like ".mp3"; case is ignored.
+                If LCase(AFile.Extension.ToString) = LCase(arrFileTypes(i)) Then
+                    Dim vFile As Object = New Object
+                    vFile = AFile.FullName
+                    colRecursiveSearchResults.Add(vFile)
+                    ' A type listed twice still adds the file once.
+                    Exit For
+                End If
+            Next
+        Next
+        If booTopLevel Then System.Windows.Forms.Application.DoEvents()
+        Return colFiles
+    End Function
+End Class
