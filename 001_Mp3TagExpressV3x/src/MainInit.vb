@@ -27,7 +27,7 @@ Module MainInit
     Public Sub Main()
         ' The thread must be STA before any COM-based control is created on it, so this has to
         ' stay ahead of every form or control.
-        Thread.CurrentThread.SetApartmentState(ApartmentState.STA)
+        If Thread.CurrentThread.GetApartmentState() <> ApartmentState.STA Then Thread.CurrentThread.SetApartmentState(ApartmentState.STA)
 
         'Environment Checks
         GetEnvironment()
@@ -51,14 +51,14 @@ Module MainInit
         End Try
 
         'Set the Main Thread Apartment State so the WebBrowser Control does not crash
-        Thread.CurrentThread.SetApartmentState(ApartmentState.STA)
+        If Thread.CurrentThread.GetApartmentState() <> ApartmentState.STA Then Thread.CurrentThread.SetApartmentState(ApartmentState.STA)
 
         If GlbAppVars.GlbDisableGlobalExceptionHandler = False Then
             Dim d As AppDomain = AppDomain.CurrentDomain
         End If
 
         'Get the Command Line Argument
-        GlbVars.GlbCommandLineArg = Command()
+        GlbVars.GlbCommandLineArg = Interaction.Command()
         'Check for the Start Silent Flag 
         If Microsoft.VisualBasic.Right(GlbVars.GlbCommandLineArg, 7) = "-silent" Then
             ' The test above matches only when the command line ends in lowercase "-silent".
@@ -112,6 +112,11 @@ Module MainInit
         Catch ex As Exception
             MsgBox("Error: " & ex.Message)
         End Try
+
+        'Create the program's data folders
+        IO.Directory.CreateDirectory(GlbVars.GlbApplicationDataSettings)
+        IO.Directory.CreateDirectory(GlbVars.GlbApplicationDataLogs)
+        IO.Directory.CreateDirectory(GlbVars.GlbApplicationDataStore & "\" & GlbAppVars.structAppProductInfo.strUpdateDestinationPath)
 
         If Environment.OSVersion.Platform.ToString = "Win32NT" Then
         End If

@@ -9,7 +9,7 @@ Module Preferences
 
     ''' <summary>
     ''' File name for the Application section, joined to GlbVars.GlbApplicationDataSettings. In this
-    ''' module only SavePrefsApp uses it.
+    ''' module LoadPrefsApp and SavePrefsApp use it.
     ''' </summary>
     Public strAppPrefIniFile As String = "AppPref.ini"
     Public strRipperIniFile As String = "Ripper.ini"
@@ -56,7 +56,7 @@ Module Preferences
     '*********************************************************************************************************************************************
     Private Function LoadPrefsApp() As Boolean
 
-        Dim objIniFile As New IniFile(GlbVars.GlbApplicationDataSettings & "\" & strUserPrefIniFile)
+        Dim objIniFile As New IniFile(GlbVars.GlbApplicationDataSettings & "\" & strAppPrefIniFile)
 
         GlbAppVars.structAppPreferences.strHelpPath = objIniFile.GetString("Application", "HelpPath", "Help")
         ' Falls back to "UserPref.ini" when the key is absent. The result decides which file every

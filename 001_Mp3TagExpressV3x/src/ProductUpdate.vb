@@ -238,6 +238,29 @@ Module ProductUpdate
         'end parse of product update control file
     End Function
 
+    ''' <summary>
+    ''' Shows the progress window and downloads strDownloadFile from the update (or fixes) site into
+    ''' its destination folder on a background thread, so the window stays usable and Cancel works.
+    ''' </summary>
+    Private Sub DownloadProductUpdate()
+        Dim strURL As String = GlbAppVars.structAppProductInfo.strUpdateDownloadURL
+        Dim strDestPath As String = GlbAppVars.structAppProductInfo.strUpdateDestinationPath
+        If UpdateType = 2 Then
+            strURL = GlbAppVars.structAppProductInfo.strFixesDownloadURL
+            strDestPath = GlbAppVars.structAppProductInfo.strFixesDestinationPath
+        End If
+        clsAppForms.ProgressForm = New frmProgress()
+        clsAppForms.ProgressForm.Text = GlbVars.GlbAppName + " Update"
+        clsAppForms.ProgressForm.lblProgressMessage.Text = ""
+        clsAppForms.ProgressForm.ProgressBarProgress.Visible = True
+        clsAppForms.ProgressForm.Show()
+        Dlw = New DownloadWorker(strURL + "/" + strDownloadFile, GlbVars.GlbApplicationDataStore + "\" + strDestPath + "\" + strDownloadFile)
+        AddHandler Dlw.ProgressChanged, AddressOf dlw_ProgressChanged
+        DlwThread = New Thread(AddressOf Dlw.DownloadFile)
+        DlwThread.IsBackground = True
+        DlwThread.Start()
+    End Sub
+
     Private Sub dlw_ProgressChanged(ByRef sender As DownloadWorker)
         clsAppForms.ProgressForm.Text = GlbVars.GlbAppName + " Update " + Format(sender.Progress, "0 %")
         clsAppForms.ProgressForm.ProgressBarProgress.Value = CInt(sender.Progress * 100)
@@ -260,7 +283,7 @@ Module ProductUpdate
                 DlwThread = Nothing
                 Dlw = Nothing
                 If UpdateType = 1 Then
-                    My.Forms.frmProgress.lblProgressMessage.Text = "Download to: " & GlbVars.GlbApplicationDataStore & "\" & GlbAppVars.structAppProductInfo.strUpdateDestinationPath & " Completed."
+                    clsAppForms.ProgressForm.lblProgressMessage.Text = "Download to: " & GlbVars.GlbApplicationDataStore & "\" & GlbAppVars.structAppProductInfo.strUpdateDestinationPath & " Completed."
                 ElseIf UpdateType = 2 Then
                     clsAppForms.ProgressForm.lblProgressMessage.Text = "Download to: " & GlbVars.GlbApplicationDataStore & "\" & GlbAppVars.structAppProductInfo.strFixesDestinationPath & " Completed."
                 End If
