@@ -20,7 +20,7 @@ Public Class MusicBrainz
         If doc Is Nothing Then Return Nothing
         Dim bestId As String = Nothing
         Dim bestScore As Integer = -1
-        For Each node As XmlElement In Select(doc, "//mb:artist-list/mb:artist")
+        For Each node As XmlElement In SelectNodes(doc, "//mb:artist-list/mb:artist")
             Dim score As Integer
             If Not Integer.TryParse(node.GetAttribute("score", "http://musicbrainz.org/ns/ext#-2.0"), score) Then score = 0
             If score > bestScore Then
@@ -44,7 +44,7 @@ Public Class MusicBrainz
         End If
         If doc Is Nothing Then Return Nothing
         Dim albums As New List(Of Album)
-        For Each node As XmlElement In Select(doc, "//mb:release-list/mb:release")
+        For Each node As XmlElement In SelectNodes(doc, "//mb:release-list/mb:release")
             Dim objAlbum As New Album
             objAlbum.Id = node.GetAttribute("id")
             objAlbum.Title = ChildText(node, "title")
@@ -63,7 +63,7 @@ Public Class MusicBrainz
         Dim tracks As New List(Of Track)
         Dim doc As XmlDocument = GetXml("release/" & Uri.EscapeDataString(albumId) & "?inc=recordings")
         If doc Is Nothing Then Return tracks
-        For Each node As XmlElement In Select(doc, "//mb:medium-list/mb:medium/mb:track-list/mb:track")
+        For Each node As XmlElement In SelectNodes(doc, "//mb:medium-list/mb:medium/mb:track-list/mb:track")
             Dim recording As XmlElement = CType(node.Item("recording", MmdNamespace), XmlElement)
             Dim objTrack As New Track
             objTrack.Title = ChildText(node, "title")
@@ -94,7 +94,7 @@ Public Class MusicBrainz
         End Try
     End Function
 
-    Private Shared Function [Select](ByVal doc As XmlDocument, ByVal strXPath As String) As XmlNodeList
+    Private Shared Function SelectNodes(ByVal doc As XmlDocument, ByVal strXPath As String) As XmlNodeList
         Dim ns As New XmlNamespaceManager(doc.NameTable)
         ns.AddNamespace("mb", MmdNamespace)
         Return doc.SelectNodes(strXPath, ns)
