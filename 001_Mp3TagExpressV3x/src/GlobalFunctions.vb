@@ -272,7 +272,7 @@ Module GlobalFunctions
         strTempFullPath = strFullPath
         ' Element 0, the drive, is skipped. Every later element becomes a folder under the target,
         ' so pass a folder path. "D:\music\a" with target "E:\bak" gives "E:\bak\music\a".
-        arrPathElements = strTempFullPath.Split("\")
+        arrPathElements = strTempFullPath.Split("\"c, "/"c)
 
         strRetPath = strTargetPath
         For idx = 1 To arrPathElements.Length - 1
@@ -302,9 +302,9 @@ Module GlobalFunctions
         ' input:  c:\temp\folder
         ' output: folder
         Dim strReturnValue As String = ""
-        ' No backslash, or a trailing one, gives "".
+        ' No separator (\ or /), or a trailing one, gives "".
         For idx = strPathName.Length To 1 Step -1
-            If Mid(strPathName, idx, 1) = "\" Then
+            If Mid(strPathName, idx, 1) = "\" OrElse Mid(strPathName, idx, 1) = "/" Then
                 strReturnValue = Right(strPathName, Len(strPathName) - idx)
                 Exit For
             End If
@@ -321,7 +321,7 @@ Module GlobalFunctions
         Dim strNewFullFileName As String
 
         strTempTargetFolder = strTargetFolder
-        arrPathElements = strTempTargetFolder.Split("\")
+        arrPathElements = strTempTargetFolder.Split("\"c, "/"c)
         strLastFolderElement = arrPathElements(arrPathElements.Length - 1)
 
         strNewFullFileName = ""
@@ -344,7 +344,7 @@ Module GlobalFunctions
         iPathLen = 0
         iPathLen = Len(strFullFileName)
         For idx = iPathLen To 1 Step -1
-            If Mid(strFullFileName, idx, 1) = "\" Then
+            If Mid(strFullFileName, idx, 1) = "\" OrElse Mid(strFullFileName, idx, 1) = "/" Then
                 strFileName = Right(strFullFileName, iPathLen - idx)
                 Exit For
             End If
@@ -357,9 +357,9 @@ Module GlobalFunctions
         Dim idx As Integer, iPathLen As Integer
         Dim strFilePath = ""
         iPathLen = Len(strFullFileName)
-        ' No backslash gives "".
+        ' No separator (\ or /) gives "".
         For idx = iPathLen To 1 Step -1
-            If Mid(strFullFileName, idx, 1) = "\" Then
+            If Mid(strFullFileName, idx, 1) = "\" OrElse Mid(strFullFileName, idx, 1) = "/" Then
                 strFilePath = Left(strFullFileName, idx - 1)
                 Exit For
             End If
@@ -373,7 +373,7 @@ Module GlobalFunctions
         Dim strRetValue = ""
         iPathLen = Len(strFullPathName)
         For idx = iPathLen To 1 Step -1
-            If Mid(strFullPathName, idx, 1) = "\" Then
+            If Mid(strFullPathName, idx, 1) = "\" OrElse Mid(strFullPathName, idx, 1) = "/" Then
                 strRetValue = Right(strFullPathName, iPathLen - idx)
                 Exit For
             End If

@@ -363,6 +363,22 @@ Partial Public Class frmMainForm
 	End Sub
 
 	''' <summary>
+	''' A click on a column header sorts the list by that column; another click on the same header
+	''' reverses the order. The sorter is installed on the first click, so until then the rows keep
+	''' the order they were added in.
+	''' </summary>
+	Private Sub ListViewPlayList_ColumnClick(ByVal sender As Object, ByVal e As ColumnClickEventArgs) Handles ListViewPlayList.ColumnClick
+		If e.Column = lvwColumnSorter.SortColumn AndAlso lvwColumnSorter.Order = SortOrder.Ascending Then
+			lvwColumnSorter.Order = SortOrder.Descending
+		Else
+			lvwColumnSorter.SortColumn = e.Column
+			lvwColumnSorter.Order = SortOrder.Ascending
+		End If
+		ListViewPlayList.ListViewItemSorter = lvwColumnSorter
+		ListViewPlayList.Sort()
+	End Sub
+
+	''' <summary>
 	''' Check whether the audio stream is currently active.
 	''' </summary>
 	''' <remarks></remarks>

@@ -191,7 +191,7 @@ Partial Public Class frmMainForm
 	End Sub
 
 	Private Sub mnuFileListRemoveTrack_Click(
-		ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileListRemoveSelectedItems.Click
+		ByVal sender As System.Object, ByVal e As System.EventArgs)
 
 		RemoveTracksFromPlayList()
 

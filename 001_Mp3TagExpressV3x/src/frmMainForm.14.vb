@@ -40,7 +40,7 @@ Partial Public Class frmMainForm
 
         For Each objItem In ListViewPlayList.SelectedItems
             If objItem.SubItems(GetListViewColIdx(ListViewPlayList, "colItemType")).Text = "File" Then
-                strFileStructure = objItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text.Split("\")
+                strFileStructure = objItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text.Split("\"c, "/"c)
                 ' This needs at least a root, artist folder, album folder and file. For example,
                 ' "C:\Artist\Album\Song.mp3" splits into 4 parts. Length-3 is "Artist", Length-2
                 ' is "Album" and Length-1 is "Song.mp3".

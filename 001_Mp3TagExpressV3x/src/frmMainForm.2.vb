@@ -68,9 +68,8 @@ Partial Public Class frmMainForm
         ' Created after InitializeComponent because ListViewPlayList does not exist before that
         ' call, so attaching the sorter earlier would throw a NullReferenceException.
         lvwColumnSorter = New ListViewColumnSorter()
-        ' Setting ListViewItemSorter sorts the list at once with this comparer. The list is still
-        ' empty here, so that first sort does nothing.
-        ListViewPlayList.ListViewItemSorter = lvwColumnSorter
+        ' It becomes the list's ListViewItemSorter at the first column header click (Mono re-sorts
+        ' on every Add with an installed sorter, and one whose Order is None scrambles the rows).
         ' Shared through GlbAppVars, so every new form replaces the device object any earlier form
         ' created.
         GlbAppVars.dcCDDevice = New DeviceController.CDDevice()

@@ -310,10 +310,9 @@ Partial Public Class frmMainForm
     'Flag to enable buttons in TagEditor User control
     Public booFileListDirtyFlag As Boolean
     ''' <summary>
-    ''' Starts at 0, which is also the index of the first list item, so the default does not mean
-    ''' nothing has been found yet.
+    ''' Starts at -1, before the first list item, so a new search begins at row 0.
     ''' </summary>
-    Private iLastFoundItemIdx As Integer
+    Private iLastFoundItemIdx As Integer = -1
     'Vars for use in displaying Feature ToolTips in hint bar at bottom of form
     Private clsID3Editor As ID3Parser
     'Var to trap when main form resizes to maximized.

@@ -733,8 +733,8 @@ Partial Public Class frmMainForm
             Exit Sub
         End If
 
-        ' The search resumes one row after the previous hit. After a reset to 0 it starts at row
-        ' 1.
+        ' The search resumes one row after the previous hit. After a reset to -1 it starts at row
+        ' 0.
         lvwListItem = FindListViewItems(ListViewPlayList, txtFindTextInFileList.Text, False, True, iLastFoundItemIdx + 1)
 
         Try
@@ -758,7 +758,7 @@ Partial Public Class frmMainForm
                     ListViewPlayList.Focus()
 
                     iFoundItems = 0
-                    iLastFoundItemIdx = 0
+                    iLastFoundItemIdx = -1
                 Else
                     statMainForm.Text = "No occurances of " & txtFindTextInFileList.Text & " found."
                 End If
@@ -836,7 +836,7 @@ Partial Public Class frmMainForm
     Private Sub txtFindTextInFileList_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtFindTextInFileList.TextChanged
         ' Editing the search text restarts the search from the top.
         iFoundItems = 0
-        iLastFoundItemIdx = 0
+        iLastFoundItemIdx = -1
     End Sub
 #End Region
 
