@@ -142,9 +142,8 @@ Partial Public Class frmMainForm
                             End If
                         Else
                             ' CountChr is the position of the separator's first character. For
-                            ' "Artist - Song.mp3", CountChr is 7, so Left gives "Artist " and the
-                            ' trim drops the space.
-                            strArtist = Trim(Strings.Left(strShortFileName, CountChr))
+                            ' "Artist - Song.mp3", CountChr is 7, so Left gives "Artist".
+                            strArtist = Trim(Strings.Left(strShortFileName, CountChr - 1))
                         End If
                         ' This skips the 3-character separator. With length 17 and CountChr 7,
                         ' Right(17 - 9) gives "Song.mp3".

@@ -56,6 +56,7 @@ Partial Public Class frmMainForm
                             strFullFileName = item.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text
                             '---Tag artist---
                             If .arrReplaceInEnabled(0) And strTagArtist.Length > 0 And strTagAlbum.Length > 0 Then
+                                strNewArtist = strTagArtist
                                 If .arrReplaceAlbum(0) Then
                                     strNewArtist = RemoveString(strTagArtist, strTagAlbum)
                                 End If
@@ -67,6 +68,7 @@ Partial Public Class frmMainForm
                             End If
                             '---Tag Album---
                             If .arrReplaceInEnabled(1) And strTagAlbum.Length > 0 And strTagArtist.Length > 0 Then
+                                strNewAlbum = strTagAlbum
                                 If .arrReplaceArtist(1) Then
                                     strNewAlbum = RemoveString(strTagAlbum, strTagArtist)
                                 End If

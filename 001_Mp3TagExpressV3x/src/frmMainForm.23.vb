@@ -217,6 +217,7 @@ Partial Public Class frmMainForm
                             strFilePath = GetFilePath(objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text)
                             strFilename = objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFileName")).Text
                             strTagValue = StrConv(CType(strFilename, String), VbStrConv.ProperCase)
+                            strTagValue = Microsoft.VisualBasic.Left(strTagValue, strTagValue.Length - 3) & LCase(GetFileExtension(CType(strTagValue, String), 3))
                             Try
                                 If strCurrPlayingFile = objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text Then
                                     PlayMp3FileStop()

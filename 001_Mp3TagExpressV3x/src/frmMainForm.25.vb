@@ -268,6 +268,7 @@ EndMusicIPLookup:
         Dim stringTrackGenre As String
         Dim stringTrackNumber As String
         Dim stringTrackReleaseID As String
+        Dim stringTrackAlbum As String = ""
         Dim strTrackArtistName As String = ""
         Dim exTrackID3 As Exception
 
@@ -334,9 +335,11 @@ EndMusicIPLookup:
             flReleaseList = objDataSet.Tables("release")
 
             stringTrackReleaseID = flReleaseList.Rows(0).Item(0)
+            stringTrackAlbum = flReleaseList.Rows(0).Item(1)
             stringTrackYear = flReleaseList.Rows(0).Item(2)
         Catch exTrackID3
             stringTrackReleaseID = ""
+            stringTrackAlbum = ""
             stringTrackYear = ""
         End Try
 
@@ -389,11 +392,11 @@ EndMusicIPLookup:
         End If
 
         ' Add to the result Collection object
-        colTrackData.Add(stringTrackTitleID)
+        colTrackData.Add(stringTrackTitle)
         colTrackData.Add(stringTrackArtist)
-        colTrackData.Add(stringTrackReleaseID)
+        colTrackData.Add(stringTrackAlbum)
         colTrackData.Add(stringTrackNumber)
-        colTrackData.Add(strTrackArtistName)
+        colTrackData.Add(stringTrackYear)
         colTrackData.Add(stringTrackGenre)
 
         Return colTrackData

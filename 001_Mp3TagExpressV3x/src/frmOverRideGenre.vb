@@ -58,11 +58,11 @@ Public Class frmOverRideGenre
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
         strNewTagValue = cboOverRideGenre.Text
-        strNewV2TagValue = txtV2Genre.Text
         GlbAppVars.structPreferences.booCopyV1GenreToV2Genre = chkCopyV1GenreToV2Genre.Checked
         If GlbAppVars.structPreferences.booCopyV1GenreToV2Genre = True Then
             If txtV2Genre.Text = "" And Not cboOverRideGenre.Text = "" Then txtV2Genre.Text = cboOverRideGenre.Text
         End If
+        strNewV2TagValue = txtV2Genre.Text
         ' This stays False on Cancel; the caller reads it with the strNew values.
         booActionSave = True
         Me.Close()

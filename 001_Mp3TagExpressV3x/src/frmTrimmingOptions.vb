@@ -401,7 +401,7 @@ Public Class frmTrimmingOptions
         If chkReplacePercentTwenty.Checked = True Then
             arrReplaceTypesEnabled(7) = True
             If txtReplacePercentTwentyWith.Text <> "Nothing" Then
-                arrReplaceValues(7) = txtReplacePercentTwentyWith.Text
+                arrReplaceValues(7) = Replace(txtReplacePercentTwentyWith.Text, "Space", " ")
             Else
                 arrReplaceValues(7) = ""
             End If
