@@ -652,7 +652,7 @@ Partial Public Class frmRipAudioCD
                                         If result Then
 
                                             'On a succesful ripping, write the MP3 tag info
-                                            SaveMp3TagsForTrack(strTargetFileNameMp3, intCDTrackId, strFreeDBTrackTitle)
+                                            If ChkAutoTagTracks.Checked Then SaveMp3TagsForTrack(strTargetFileNameMp3, intCDTrackId, strFreeDBTrackTitle)
 
                                         Else
 

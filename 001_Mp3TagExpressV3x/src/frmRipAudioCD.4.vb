@@ -55,8 +55,8 @@ Partial Public Class frmRipAudioCD
 
             tfFile = TagLib.File.Create(strFileName)
 
-            Dim v1Tag As TagLib.Id3v1.Tag = CType(tfFile.GetTag(TagLib.TagTypes.Id3v1), TagLib.Id3v1.Tag)
-            Dim v2Tag As TagLib.Id3v2.Tag = CType(tfFile.GetTag(TagLib.TagTypes.Id3v2), TagLib.Id3v2.Tag)
+            Dim v1Tag As TagLib.Id3v1.Tag = CType(tfFile.GetTag(TagLib.TagTypes.Id3v1, True), TagLib.Id3v1.Tag)
+            Dim v2Tag As TagLib.Id3v2.Tag = CType(tfFile.GetTag(TagLib.TagTypes.Id3v2, True), TagLib.Id3v2.Tag)
 
             'Set the Id3 V1 tags
             v1Tag.Performers = New String() {Trim(Microsoft.VisualBasic.Left(txtCDArtist.Text, 30))}
@@ -518,7 +518,7 @@ Partial Public Class frmRipAudioCD
         ' given the audio tracks of the disc, add them to the listview
 
 
-        If Not IO.Directory.Exists(path) Then Return False
+        If Not m_drive.IsCDReady() Then Return False
 
         tsLblStatus.Text = "Retrieving tracks..."
         UpdateEventLog(txtStatus, tsLblStatus.Text)

@@ -544,7 +544,7 @@ Partial Public Class frmRipAudioCD
     Private Sub tmrCDPlayerEvents_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrCDPlayerEvents.Tick
         'Update track info during play sessions
         If iCurrPlayingTrack + 1 <> GlbAppVars.dcCDDevice.CurrentTrack Then
-            If GlbAppVars.dcCDDevice.CurrentTrack < GlbAppVars.dcCDDevice.TotalTracks Then
+            If GlbAppVars.dcCDDevice.CurrentTrack <= GlbAppVars.dcCDDevice.TotalTracks Then
                 lvDiscContents.Items(iCurrPlayingTrack).BackColor = Color.WhiteSmoke
                 lvDiscContents.Items(GlbAppVars.dcCDDevice.CurrentTrack - 1).BackColor = Color.LightBlue
                 lvDiscContents.Items(GlbAppVars.dcCDDevice.CurrentTrack - 1).Focused = True
