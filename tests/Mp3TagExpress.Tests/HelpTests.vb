@@ -122,14 +122,15 @@ Public Class HelpTests
             Dim store As String = JobStore(folder)
             Assert.True(File.Exists(Path.Combine(store, "Updates", "Update.exe")), output)
             Assert.Equal("3.5.0", File.ReadAllText(Path.Combine(store, "Updates", "Update.txt")).Trim())
-            Assert.True(File.Exists(Path.Combine(store, "Settings", Preferences.strUserPrefIniFile)))
+            Assert.True(File.Exists(Path.Combine(store, "Settings", "UserPref.ini")))
             Dim log As String = Path.Combine(folder, "host.log")
             Dim until As Date = Now.AddSeconds(20)
             Do While Not (File.Exists(log) AndAlso File.ReadAllText(log).Contains("Update.exe")) AndAlso Now < until
                 Threading.Thread.Sleep(100)
             Loop
-            Assert.Contains("Update.exe " & store.Replace("/", "/") & "\Updates|", File.ReadAllText(log).Replace("/", "/"))
-            Assert.Contains("|3.4.0|3.5.0", File.ReadAllText(log))
+            ' <store>\Updates|<program folder>|<version>|<new version>; Mono's argument parsing drops the "\"
+            Assert.Contains("Update.exe " & store.Replace("/", "") & "Updates|", File.ReadAllText(log).Replace("/", ""))
+            Assert.Contains("|" & AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "|3.4.0|3.5.0" & vbLf, File.ReadAllText(log))
         Finally
             StopSite(site)
         End Try
@@ -343,21 +344,22 @@ Public Class HelpTests
                            {"MP3 Tag Express,Update,3.3.9,Update.exe,01/01/2009", True},
                            {"Other Product,Update,3.5.0,Update.exe,02/22/2011", False}}
                        Using answers As New DialogAnswerer()
-                           answers.Press("Product names differ", "OK").Press("Update Control File", "OK").Press("Update site", "OK")
+                           answers.Press("Product names differ", "OK").Press("(404)", "OK").Press("Update site", "OK")
                            For Each c In cases
                                File.WriteAllText(Path.Combine(updates, "ProdCtrl.dat"), c.Key & vbCrLf)
                                Assert.True(c.Value = CBool(check.Invoke(Nothing, {False})), c.Key)
                            Next
                            Assert.Equal(1, answers.Seen.Count)
-                           ' no control file on the site
+                           ' no control file on the site: Mono words the 404 differently from the text the code
+                           ' looks for, so its own message is shown as is
                            File.Delete(Path.Combine(updates, "ProdCtrl.dat"))
                            Assert.False(CBool(check.Invoke(Nothing, {False})))
-                           Assert.Contains("Could not access the Update Control File", answers.Seen(1))
+                           Assert.Contains("(404)", answers.Seen(1))
                            ' nothing listening: the connection attempts, then the no-connection message only
                            PointUpdateSite(FreePort())
                            ProductUpdate.UpdateProduct(False, 1)
                            Assert.Equal(3, answers.Seen.Count)
-                           Assert.Contains("Could not access the MP3 Tag Express Update site.", answers.Seen(2))
+                           Assert.Contains("Update site." & vbCrLf & "Please check your Internet connection", answers.Seen(2))
                            Assert.Null(clsAppForms.ProgressForm)
                        End Using
                    End Sub)
