@@ -44,6 +44,55 @@ Public Class HelpTests
         p.WaitForExit(5000)
     End Sub
 
+    ''' <summary>
+    ''' A slow update site on a free port: ProdCtrl.dat names Big.bin, which is sent 4 KB every
+    ''' 100 ms, so a download is still running when the user cancels it.
+    ''' </summary>
+    Private Shared Function StartSlowSite(ByRef port As Integer) As TcpListener
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        port = CType(l.LocalEndpoint, IPEndPoint).Port
+        Dim t As New Threading.Thread(Sub()
+                                          Try
+                                              Do
+                                                  Dim c As TcpClient = l.AcceptTcpClient()
+                                                  Threading.ThreadPool.QueueUserWorkItem(Sub() ServeSlow(c))
+                                              Loop
+                                          Catch ex As Exception
+                                          End Try
+                                      End Sub)
+        t.IsBackground = True
+        t.Start()
+        Return l
+    End Function
+
+    Private Shared Sub ServeSlow(ByVal c As TcpClient)
+        Try
+            Using s As NetworkStream = c.GetStream(), r As New StreamReader(s)
+                Dim request As String = r.ReadLine()
+                Do While r.ReadLine() <> ""
+                Loop
+                Dim big As Boolean = request.Contains("Big.bin")
+                Dim body() As Byte = Text.Encoding.ASCII.GetBytes("MP3 Tag Express,Update,3.5.0,Big.bin,06/01/2011" & vbCrLf)
+                Dim size As Integer = If(big, 1024 * 1024, body.Length)
+                Dim head() As Byte = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Content-Length: " & size & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+                s.Write(head, 0, head.Length)
+                If Not big Then
+                    s.Write(body, 0, body.Length)
+                Else
+                    Dim chunk(4095) As Byte
+                    For sent As Integer = 0 To size - 1 Step chunk.Length
+                        s.Write(chunk, 0, chunk.Length)
+                        Threading.Thread.Sleep(100)
+                    Next
+                End If
+            End Using
+        Catch ex As IOException
+        Finally
+            c.Close()
+        End Try
+    End Sub
+
     Private Shared Sub PointUpdateSite(ByVal port As Integer)
         GlbAppVars.structAppProductInfo.strUpdateDownloadURL = "http://127.0.0.1:" & port & "/updates"
     End Sub
@@ -90,10 +139,38 @@ Public Class HelpTests
                    Dim f As frmMainForm = TestEnv.OpenMainForm(answers)
                    PointUpdateSite(CInt(port))
                    CallPrivate(f, "mnuItmHelpCheckForUpdates_Click", f, EventArgs.Empty)
-                   Console.WriteLine("progress: " & clsAppForms.ProgressForm.Text)
+                   Dim progress As frmProgress = clsAppForms.ProgressForm
+                   Console.WriteLine("progress: " & progress.Text)
+                   AddHandler progress.lblProgressMessage.TextChanged, Sub() Console.WriteLine("message: " & progress.lblProgressMessage.Text)
                    Pump(60000)
                    Throw New TimeoutException("the program did not end")
                End Sub)
+    End Sub
+
+    Public Shared Sub CancelJob(ByVal port As String)
+        Ui.Run(Sub()
+                   TestEnv.Fresh()
+                   Dim answers As New DialogAnswerer()
+                   answers.Press("Application Re-start Advisory", "Ok").Press("Confirm Update", "Yes").Press("Cancel the current process", "Yes")
+                   Dim f As frmMainForm = TestEnv.OpenMainForm(answers)
+                   PointUpdateSite(CInt(port))
+                   CallPrivate(f, "mnuItmHelpCheckForUpdates_Click", f, EventArgs.Empty)
+                   Dim progress As frmProgress = clsAppForms.ProgressForm
+                   Do Until progress.Text.Contains("%")
+                       Pump(20)
+                   Loop
+                   FindButton(progress, "Cancel").PerformClick()
+                   Dim until As Date = Now.AddSeconds(10)
+                   Do Until (clsAppForms.ProgressForm Is Nothing AndAlso Not File.Exists(GlbVars.GlbApplicationDataStore & "\Updates\Big.bin")) OrElse Now > until
+                       Pump(50)
+                   Loop
+                   Assert.Null(clsAppForms.ProgressForm)
+                   Assert.Null(ProductUpdate.Dlw)
+                   Assert.False(progress.Visible)
+                   Assert.False(File.Exists(GlbVars.GlbApplicationDataStore & "\Updates\Big.bin"))
+                   Assert.False(File.Exists(GlbVars.GlbApplicationDataStore & "\Updates\Update.txt"))
+               End Sub)
+        Console.WriteLine("JOB OK")
     End Sub
 
     Public Shared Sub AbortJob()
@@ -120,6 +197,7 @@ Public Class HelpTests
             Assert.Contains("progress: MP3 Tag Express Update", output)
             Assert.DoesNotContain("did not end", output)
             Dim store As String = JobStore(folder)
+            Assert.True(output.Contains("message: Download to: " & Path.GetDirectoryName(store) & "\Mp3 Tag Express\Updates Completed."), output)
             Assert.True(File.Exists(Path.Combine(store, "Updates", "Update.exe")), output)
             Assert.Equal("3.5.0", File.ReadAllText(Path.Combine(store, "Updates", "Update.txt")).Trim())
             Assert.True(File.Exists(Path.Combine(store, "Settings", "UserPref.ini")))
@@ -133,6 +211,18 @@ Public Class HelpTests
             Assert.Contains("|" & AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c) & "|3.4.0|3.5.0" & vbLf, File.ReadAllText(log))
         Finally
             StopSite(site)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UpdateDownloadStopsOnCancel()
+        Dim port As Integer
+        Dim site As TcpListener = StartSlowSite(port)
+        Try
+            Dim output As String = RunJob(TestEnv.Fresh(), "CancelJob", port.ToString())
+            Assert.True(output.Contains("JOB OK"), output)
+        Finally
+            site.Stop()
         End Try
     End Sub
 
@@ -336,6 +426,7 @@ Public Class HelpTests
                        PointUpdateSite(port)
                        Directory.CreateDirectory(GlbVars.GlbApplicationDataStore & "\Updates")
                        ProductUpdate.UpdateType = 1
+                       GlbAppVars.structPreferences.booUpdateAppRestartAdvisory = False
                        Dim check As MethodInfo = GetType(ProductUpdate).GetMethod("CheckForProductUpdates", BindingFlags.NonPublic Or BindingFlags.Static)
                        Dim cases As New Dictionary(Of String, Boolean) From {
                            {"MP3 Tag Express,Update,3.4.0,Update.exe,02/22/2010", False},
