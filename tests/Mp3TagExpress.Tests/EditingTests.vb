@@ -3,12 +3,21 @@ Imports Mp3TagExpressV3x
 ''' <summary>The main window's tag and file editing operations (Editing panel and file list menus).</summary>
 Public Class EditingTests
 
-    ''' <summary>Encodes tagged MP3s (name, artist, album, title, track) under folder/Music and lists them.</summary>
+    ''' <summary>
+    ''' Encodes tagged MP3s (name under folder/Music, artist, album, title, track, seconds) and lists them as
+    ''' adding the folder Music does, with a header row for each folder.
+    ''' </summary>
     Private Shared Function Load(ByVal f As frmMainForm, ByVal folder As String, ParamArray files()() As String) As ListView
+        Dim group As String = ""
         For Each d In files
-            TestMedia.MakeMp3(Path.Combine(folder, "Music", d(0).Replace("\", "/")), 0.3, artist:=d(1), album:=d(2), title:=d(3),
+            TestMedia.MakeMp3(Path.Combine(folder, "Music", d(0).Replace("\", "/")), CDbl(If(d.Length > 5, d(5), "0.3")), artist:=d(1), album:=d(2), title:=d(3),
                               track:=CInt(If(d.Length > 4, d(4), "0")), year:=2001, genre:="Rock")
-            CallPrivate(f, "AddFileToFileList", False, "Music", folder & "\Music\" & d(0), False)
+            Dim full As String = folder & "\Music\" & d(0)
+            If group <> "Music" & GetFilePath("\" & d(0)) Then
+                group = "Music" & GetFilePath("\" & d(0))
+                CallPrivate(f, "AddFileToFileList", True, group, full, False)
+            End If
+            CallPrivate(f, "AddFileToFileList", False, group, full, False)
         Next
         Return CType(GetField(f, "ListViewPlayList"), ListView)
     End Function
@@ -142,6 +151,88 @@ Public Class EditingTests
                      Dim r = Row(lv, "Other One.mp3")
                      Assert.Equal({"X", "Y", "Z", "Other One.mp3"}, {Cell(r, "colTagArtist"), Cell(r, "colTagAlbum"), Cell(r, "colTagTitle"), Cell(r, "colFileName")})
                      Assert.Equal({"My Song.mp3", "Other One.mp3"}, Directory.GetFiles(Path.Combine(folder, "Music")).Select(Function(p) Path.GetFileName(p)).OrderBy(Function(s) s).ToArray())
+                 End Sub)
+    End Sub
+
+    Private Shared Function Tags(ByVal lv As ListView, ByVal name As String, ParamArray cols() As String) As String()
+        Return cols.Select(Function(c) Cell(Row(lv, name), c)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub CloningFillsTagsFromFoldersFileNamesAndArtist()
+        WithMain(Sub(f, folder)
+                     Dim lv = Load(f, folder, {"Queen\Jazz\Mustapha.mp3", "", "", ""}, {"Abba - waterloo.mp3", "", "", ""},
+                                   {"The_Band_-_the weight.mp3", "", "", ""}, {"nosep.mp3", "A", "B", "Title"})
+                     SelectRows(lv, "Mustapha.mp3")
+                     CallPrivate(f, "mnuContextCloneFileStructureToArtistAlbumTitleTags_Click", f, EventArgs.Empty)
+                     Assert.Equal({"Queen", "Jazz", "Mustapha", "Cloned"}, Tags(lv, "Mustapha.mp3", "colTagArtist", "colTagAlbum", "colTagTitle", "colStatus"))
+                     Row(lv, "Mustapha.mp3").SubItems(GetListViewColIdx(lv, "colTagAlbum")).Text = ""
+                     CallPrivate(f, "mnuContextCloneCurrentFolderToAlbumTag_Click", f, EventArgs.Empty)
+                     Assert.Equal("Jazz", Cell(Row(lv, "Mustapha.mp3"), "colTagAlbum"))
+                     ' " - " and "_-_" both split artist from title; a name without either is left alone
+                     SelectRows(lv, "Abba - waterloo.mp3", "The_Band_-_the weight.mp3", "nosep.mp3")
+                     CallPrivate(f, "mnuContextCloneFileNameToTags_Click", f, EventArgs.Empty)
+                     Assert.Equal({"Abba", "Waterloo"}, Tags(lv, "Abba - waterloo.mp3", "colTagArtist", "colTagTitle"))
+                     Assert.Equal({"The_Band", "The weight"}, Tags(lv, "The_Band_-_the weight.mp3", "colTagArtist", "colTagTitle"))
+                     Assert.Equal({"A", "Title", "Unchanged"}, Tags(lv, "nosep.mp3", "colTagArtist", "colTagTitle", "colStatus"))
+                     SelectRows(lv, "Abba - waterloo.mp3")
+                     Row(lv, "Abba - waterloo.mp3").SubItems(GetListViewColIdx(lv, "colTagTitle")).Text = "03 Waterloo"
+                     CallPrivate(f, "mnuPlayListInsertArtistTagIntoTitleTag_Click", f, EventArgs.Empty)
+                     Assert.Equal("03 - Abba - Waterloo", Cell(Row(lv, "Abba - waterloo.mp3"), "colTagTitle"))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TrackNumberingRenumbersPrefixesAppendsAndSorts()
+        WithMain(Sub(f, folder)
+                     Dim lv = Load(f, folder, {"x.mp3", "A", "B", "Ex", "2"}, {"y.mp3", "A", "B", "Why", "1"}, {"z.mp3", "A", "B", "Zed", "12"})
+                     SelectRows(lv, "x.mp3", "y.mp3", "z.mp3")
+                     CallPrivate(f, "mnuContextPrefixTitleTagWithTrackNumber_Click", f, EventArgs.Empty)
+                     Assert.Equal({"02-Ex", "01-Why", "12-Zed"}, {Cell(Row(lv, "x.mp3"), "colTagTitle"), Cell(Row(lv, "y.mp3"), "colTagTitle"), Cell(Row(lv, "z.mp3"), "colTagTitle")})
+                     CallPrivate(f, "mnuContextPrefixFileNameWithTrackNumber_Click", f, EventArgs.Empty)
+                     Assert.Equal({"01-y.mp3", "02-x.mp3", "12-z.mp3"}, Directory.GetFiles(Path.Combine(folder, "Music")).Select(Function(p) Path.GetFileName(p)).OrderBy(Function(n) n).ToArray())
+                     Assert.Equal("02-x.mp3", Cell(Row(lv, "02-x.mp3"), "colFileName"))
+                     CallPrivate(f, "mnuContextSortByTrackNumber_Click", f, EventArgs.Empty)
+                     Assert.Equal({"1", "2", "12"}, lv.Items.Cast(Of ListViewItem)().Where(Function(i) Cell(i, "colItemType") = "File").Select(Function(i) Cell(i, "colTagTrackNum")).ToArray())
+                     SelectRows(lv, "01-y.mp3", "02-x.mp3", "12-z.mp3")
+                     CallPrivate(f, "mnuContextReNumberTracks_Click", f, EventArgs.Empty)
+                     Assert.Equal({" 1", " 2", " 3"}, {Cell(Row(lv, "01-y.mp3"), "colTagTrackNum"), Cell(Row(lv, "02-x.mp3"), "colTagTrackNum"), Cell(Row(lv, "12-z.mp3"), "colTagTrackNum")})
+                     SelectRows(lv, "12-z.mp3")
+                     CallPrivate(f, "mnuContextAppendTrackNumberToTrackTitle_Click", f, EventArgs.Empty)
+                     Assert.Equal("12-Zed-03", Cell(Row(lv, "12-z.mp3"), "colTagTitle"))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AutoLookupFillsTagsFromTheFingerprintTableAndReportsUnknownFiles()
+        WithMain(Sub(f, folder)
+                     Dim table As String = Path.Combine(folder, "genpuid.table")
+                     Dim log As String = Path.Combine(folder, "host.log")
+                     File.WriteAllText(table, "# test table" & vbLf)
+                     Environment.SetEnvironmentVariable("GENPUID_TABLE", table)
+                     Environment.SetEnvironmentVariable("STUB_HOST_LOG", log)
+                     ' the test host's base directory has no trailing "/", so MainInit cut a character off it
+                     GlbVars.GlbAppExecutionPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
+                     Try
+                         Dim lv = Load(f, folder, {"a.mp3", "Tagged", "Wrong", "Wrong"}, {"b.mp3", "Other", "Other", "Other", "0", "0.5"})
+                         SelectRows(lv, "a.mp3")
+                         Using answers As New DialogAnswerer()
+                             answers.Press("Online Track Lookup Advisory", "Ok")
+                             ' unknown: no result file, the row says so
+                             CallPrivate(f, "mnuAutoLookupTagsForSelected_Click", f, EventArgs.Empty)
+                             Assert.Equal("Not Found", Cell(Row(lv, "a.mp3"), "colStatus"))
+                             Dim fp As String = File.ReadAllLines(log).Last().Split(" "c).Reverse().Skip(1).First()
+                             File.AppendAllText(table, fp & "|Bohemian Rhapsody|Queen|A Night at the Opera|11|1975|Rock" & vbLf)
+                             CallPrivate(f, "mnuAutoLookupTagsForList_Click", f, EventArgs.Empty)
+                         End Using
+                         Assert.Equal({"Bohemian Rhapsody", "Queen", "A Night at the Opera", "11", "1975", "Rock", "Modified"},
+                                      Tags(lv, "a.mp3", "colTagTitle", "colTagArtist", "colTagAlbum", "colTagTrackNum", "colTagYear", "colTagGenre", "colStatus"))
+                         Assert.Equal({"Other", "Not Found"}, Tags(lv, "b.mp3", "colTagTitle", "colStatus"))
+                         Assert.False(File.Exists(Path.Combine(folder, "Music", "a.mp3.xml")))
+                     Finally
+                         Environment.SetEnvironmentVariable("GENPUID_TABLE", Nothing)
+                         Environment.SetEnvironmentVariable("STUB_HOST_LOG", Nothing)
+                     End Try
                  End Sub)
     End Sub
 
