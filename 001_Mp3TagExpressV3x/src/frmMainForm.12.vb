@@ -354,7 +354,7 @@ Partial Public Class frmMainForm
     Private Shared Function IsPathInsideFolder(ByVal strPath As String, ByVal strFolder As String) As Boolean
         ' The trailing backslash keeps "C:\Music2\x" from matching base "C:\Music". GetFullPath
         ' resolves "." and ".." on both sides first.
-        Dim strBase As String = System.IO.Path.GetFullPath(strFolder).TrimEnd("\"c) & "\"
+        Dim strBase As String = System.IO.Path.GetFullPath(strFolder.TrimEnd("\"c) & "\")
         Return System.IO.Path.GetFullPath(strPath).StartsWith(strBase, StringComparison.OrdinalIgnoreCase)
     End Function
 
