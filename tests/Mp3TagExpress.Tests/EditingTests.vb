@@ -236,4 +236,73 @@ Public Class EditingTests
                  End Sub)
     End Sub
 
+    ''' <summary>
+    ''' Runs a handler that asks for a folder and answers OK on the folder already selected (the
+    ''' program preselects its last target). Mono shows the same dialog form each time, so each
+    ''' call gets its own answerer.
+    ''' </summary>
+    Private Shared Sub InFolderDialog(ByVal f As frmMainForm, ByVal handler As String)
+        Using answers As New DialogAnswerer()
+            answers.Answer("Browse For Folder", Sub(d)
+                                                    Pump(200)
+                                                    FindButton(d, "OK").PerformClick()
+                                                End Sub)
+            CallPrivate(f, handler, f, EventArgs.Empty)
+            Assert.Equal(1, answers.Seen.Count)
+        End Using
+    End Sub
+
+    Private Shared Function FilesUnder(ByVal dir As String) As String()
+        Return Directory.GetFiles(dir, "*", SearchOption.AllDirectories).Select(Function(p) p.Substring(dir.Length + 1)).OrderBy(Function(p) p).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub FileOperationsMoveCopyQuarantineAndRenameFilesOnDisk()
+        WithMain(Sub(f, folder)
+                     Dim target As String = Path.Combine(folder, "Target")
+                     Directory.CreateDirectory(target)
+                     GlbAppVars.structPreferences.strIoLastTargetPath = target
+                     GlbAppVars.structPreferences.strIoItemQuarantinePath = Path.Combine(folder, "Quarantine")
+                     Dim lv = Load(f, folder, {"a.mp3", "Art", "Alb", "Ta"}, {"b.mp3", "Art", "Alb", "Tb"}, {"c.mp3", "Art", "Cee", "Tc"},
+                                   {"d.mp3", "Art", "Alb", "Td"}, {"e.mp3", "Eart", "Ealb", "Title E"}, {"Sub\s.mp3", "Art", "Alb", "Ts"})
+                     Using answers As New DialogAnswerer()
+                         answers.Answer("Rename File", Fills("Save", "txtNewFilename", "bee.mp3"))
+                         SelectRows(lv, "a.mp3")
+                         InFolderDialog(f, "mnuContextMoveFiles_Click")
+                         SelectRows(lv, "b.mp3")
+                         InFolderDialog(f, "mnuContextCopyFiles_Click")
+                         CallPrivate(f, "mnuContextRenameFile_Click", f, EventArgs.Empty)
+                         SelectRows(lv, "c.mp3")
+                         CallPrivate(f, "mnuContextMoveFilesToFolderNamedWithAlbumTag_Click", f, EventArgs.Empty)
+                         SelectRows(lv, "d.mp3")
+                         CallPrivate(f, "mnuContextQuarantineFiles_Click", f, EventArgs.Empty)
+                         SelectRows(lv, "e.mp3")
+                         InFolderDialog(f, "mnuContextCopyFilesToStructures_Click")
+                         CallPrivate(f, "mnuContextRenameFilesToTitleTag_Click", f, EventArgs.Empty)
+                         SelectRows(lv, "s.mp3")
+                         InFolderDialog(f, "mnuContextMoveFolderContainingFiles_Click")
+                     End Using
+                     Assert.Equal({"Music/bee.mp3", "Music/Cee/c.mp3", "Music/Title E.mp3", "Quarantine/Music/d.mp3", "Target/a.mp3", "Target/b.mp3", "Target/Eart/Ealb/e.mp3", "Target/Sub/s.mp3"},
+                                  FilesUnder(folder).Where(Function(p) p.EndsWith(".mp3")).ToArray())
+                     Assert.Equal(folder & "\Music\Title E.mp3", Cell(Row(lv, "Title E.mp3"), "colFullFileName"))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaunchFileManagerAtTheSelectedFile()
+        WithMain(Sub(f, folder)
+                     Dim log As String = Path.Combine(folder, "host.log")
+                     Environment.SetEnvironmentVariable("STUB_HOST_LOG", log)
+                     Try
+                         Dim lv = Load(f, folder, {"song.mp3", "Art", "Alb", "Ta"})
+                         SelectRows(lv, "song.mp3")
+                         CallPrivate(f, "mnuContextLaunchExplorerInFolder_Click", f, EventArgs.Empty)
+                         Pump(1000)
+                         Assert.Equal("Explorer.exe /e, /select, " & folder & "\Music\song.mp3", File.ReadAllText(log).Trim())
+                     Finally
+                         Environment.SetEnvironmentVariable("STUB_HOST_LOG", Nothing)
+                     End Try
+                 End Sub)
+    End Sub
+
 End Class
