@@ -305,4 +305,47 @@ Public Class EditingTests
                  End Sub)
     End Sub
 
+    ''' <summary>A dialog answer: ticks exactly the named check boxes, fills boxes, presses Replace.</summary>
+    Private Shared Function Ticks(ByVal boxes() As String, ByVal ParamArray boxesAndTexts() As String) As Action(Of Form)
+        Return Sub(d)
+                   Dim all As New List(Of Control) From {d}
+                   For i As Integer = 0 To Integer.MaxValue
+                       If i >= all.Count Then Exit For
+                       all.AddRange(all(i).Controls.Cast(Of Control)())
+                   Next
+                   For Each c In all.OfType(Of CheckBox)()
+                       c.Checked = boxes.Contains(c.Name)
+                   Next
+                   Fills("Replace", boxesAndTexts)(d)
+               End Sub
+    End Function
+
+    <Fact>
+    Public Sub TrimmingRemovesCharactersArtistAlbumCustomTextAndTrackNumbers()
+        WithMain(Sub(f, folder)
+                     Dim lv = Load(f, folder, {"a.mp3", "Beatles", "Beatles Abbey Road", "Come%20Together feat. X"},
+                                   {"b.mp3", "Queen", "Queen Jazz", "03 - Mustapha"}, {"04 - tune.mp3", "A", "B", "C"})
+                     SelectRows(lv, "a.mp3", "b.mp3")
+                     Using answers As New DialogAnswerer()
+                         answers.Answer("Trim Character Options", Ticks({"chkReplacePercentTwenty", "chkReplaceInTitle"}))
+                         ' "Artist" ticked without its sub-option leaves each artist as it was
+                         answers.Answer("Trim Artist/Album", Ticks({"chkReplaceInArtist", "chkReplaceInAlbum", "chkTrimArtistFromAlbum"}))
+                         answers.Answer("Custom Replace", Ticks({"chkReplaceInTitle"}, "txtValueToReplace", "feat.", "txtReplaceWith", "ft."))
+                         CallPrivate(f, "mnuContextTrimSpecialCharacters_Click", f, EventArgs.Empty)
+                         CallPrivate(f, "mnuContextTrimArtistAlbumFromTags_Click", f, EventArgs.Empty)
+                         CallPrivate(f, "mnuContextTrimCustom_Click", f, EventArgs.Empty)
+                         Assert.Equal(3, answers.Seen.Count)
+                     End Using
+                     Assert.Equal({"Beatles", "Abbey Road", "Come Together ft. X"}, Tags(lv, "a.mp3", "colTagArtist", "colTagAlbum", "colTagTitle"))
+                     Assert.Equal({"Queen", "Jazz"}, Tags(lv, "b.mp3", "colTagArtist", "colTagAlbum"))
+                     SelectRows(lv, "b.mp3")
+                     CallPrivate(f, "mnuContextTrimTrackNumFromTitleTag_Click", f, EventArgs.Empty)
+                     Assert.Equal("Mustapha", Cell(Row(lv, "b.mp3"), "colTagTitle"))
+                     SelectRows(lv, "04 - tune.mp3")
+                     CallPrivate(f, "mnuContextTrimTrackNumFromFileName_Click", f, EventArgs.Empty)
+                     Assert.True(File.Exists(Path.Combine(folder, "Music", "tune.mp3")))
+                     Assert.Equal("tune.mp3", Cell(Row(lv, "tune.mp3"), "colFileName"))
+                 End Sub)
+    End Sub
+
 End Class
