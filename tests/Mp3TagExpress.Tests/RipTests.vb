@@ -42,8 +42,20 @@ Public Class RipTests
         Return CType(GetField(f, name), T)
     End Function
 
+    Private Shared Function Txt(ByVal f As Object, ByVal name As String) As String
+        Return Ctl(Of Control)(f, name).Text
+    End Function
+
+    Private Shared Function Chk(ByVal f As Object, ByVal name As String) As CheckBox
+        Return Ctl(Of CheckBox)(f, name)
+    End Function
+
     Private Shared Function Rows(ByVal r As frmRipAudioCD) As ListView
         Return Ctl(Of ListView)(r, "lvDiscContents")
+    End Function
+
+    Private Shared Function Column(ByVal r As frmRipAudioCD, ByVal index As Integer) As String()
+        Return Rows(r).Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(index).Text).ToArray()
     End Function
 
     Private Shared Function Log(ByVal r As frmRipAudioCD) As String
@@ -61,15 +73,15 @@ Public Class RipTests
                    Dim main As frmMainForm = TestEnv.OpenMainForm()
                    Dim r As frmRipAudioCD = Nothing
                    Try
-                       r = OpenRipper(main)
-                       body(main, r)
+               r = OpenRipper(main)
+               body(main, r)
                    Finally
-                       Using answers As New DialogAnswerer()
-                           answers.Press("save your current settings", "No")
-                           If r IsNot Nothing AndAlso Not r.IsDisposed Then r.Close()
-                           Pump(100)
-                       End Using
-                       TestEnv.CloseMainForm(main)
+               Using answers As New DialogAnswerer()
+                   answers.Press("save your current settings", "No")
+                   If r IsNot Nothing AndAlso Not r.IsDisposed Then r.Close()
+                   Pump(100)
+               End Using
+               TestEnv.CloseMainForm(main)
                    End Try
                End Sub)
     End Sub
@@ -89,9 +101,9 @@ Public Class RipTests
         Directory.CreateDirectory(folder)
         Using answers As New DialogAnswerer()
             answers.Answer("Select a Folder", Sub(d)
-                                                  d.Controls.Find("txtPath", True)(0).Text = folder
-                                                  FindButton(d, "OK").PerformClick()
-                                              End Sub)
+                                          d.Controls.Find("txtPath", True)(0).Text = folder
+                                          FindButton(d, "OK").PerformClick()
+                                      End Sub)
             Click(r, "btnSaveToPath_Click")
         End Using
     End Sub
@@ -110,10 +122,10 @@ Public Class RipTests
         Dim ini As New IniFile(Path.Combine(GlbVars.GlbApplicationDataSettings, "Ripper.ini"))
         ini.WriteString("Paths", "CurrentDrive", "E:")
         WithRipper(Sub(main, r)
-                       Dim drives As ComboBox = Ctl(Of ComboBox)(r, "cboCDDrives")
-                       Assert.Equal({"D:", "E:"}, drives.Items.Cast(Of String)().ToArray())
-                       Assert.Equal("E:", drives.Text)
-                       Assert.Contains("The disc tray is open or the disc cannot be read from at this time.", Log(r))
+               Dim drives As ComboBox = Ctl(Of ComboBox)(r, "cboCDDrives")
+               Assert.Equal({"D:", "E:"}, drives.Items.Cast(Of String)().ToArray())
+               Assert.Equal("E:", drives.Text)
+               Assert.Contains("The disc tray is open or the disc cannot be read from at this time.", Log(r))
                    End Sub)
     End Sub
 
@@ -121,18 +133,18 @@ Public Class RipTests
     Public Sub GetCDInfoListsTracksAndFillsTheOneMatch()
         MakeDisc(True, {"rock", "The Artist", "The Album"})
         WithRipper(Sub(main, r)
-                       Assert.Contains("A disc exists in the drive", Log(r))
-                       GetCDInfo(r)
-                       Dim lv As ListView = Rows(r)
-                       Assert.Equal({"first SONG", "Second song", "Third song"}, lv.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToArray())
-                       Assert.Equal({"00:02", "00:03", "00:01"}, lv.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(2).Text).ToArray())
-                       Assert.Equal("0:06", Ctl(Of TextBox)(r, "txtTotalTime").Text)
-                       Assert.Equal("The Artist", Ctl(Of TextBox)(r, "txtCDArtist").Text)
-                       Assert.Equal("The Album", Ctl(Of TextBox)(r, "txtCDTitle").Text)
-                       Assert.Equal("2001", Ctl(Of TextBox)(r, "txtCDYear").Text)
-                       Assert.Equal("Rock", Ctl(Of ComboBox)(r, "cboCDGenre").Text)
-                       Assert.Contains("Retrieved disc entry.", Log(r))
-                       Assert.True(Ctl(Of Button)(r, "btnRipDisc").Enabled)
+               Assert.Contains("A disc exists in the drive", Log(r))
+               GetCDInfo(r)
+               Dim lv As ListView = Rows(r)
+               Assert.Equal({"first SONG", "Second song", "Third song"}, Column(r, 1))
+               Assert.Equal({"00:02", "00:03", "00:01"}, Column(r, 2))
+               Assert.Equal("0:06", Txt(r, "txtTotalTime"))
+               Assert.Equal("The Artist", Txt(r, "txtCDArtist"))
+               Assert.Equal("The Album", Txt(r, "txtCDTitle"))
+               Assert.Equal("2001", Txt(r, "txtCDYear"))
+               Assert.Equal("Rock", Ctl(Of ComboBox)(r, "cboCDGenre").Text)
+               Assert.Contains("Retrieved disc entry.", Log(r))
+               Assert.True(Ctl(Of Button)(r, "btnRipDisc").Enabled)
                    End Sub)
     End Sub
 
@@ -140,19 +152,19 @@ Public Class RipTests
     Public Sub GetCDInfoWithSeveralMatchesFillsTheChosenOne()
         MakeDisc(True, {"blues", "First Artist", "First Album"}, {"rock", "Second Artist", "Second Album"})
         WithRipper(Sub(main, r)
-                       Using answers As New DialogAnswerer()
-                           answers.Answer("Multiple Titles", Sub(d)
-                                                                 Dim lb As ListBox = d.Controls.Find("LBQueryResults", True).Cast(Of ListBox)().First()
-                                                                 Assert.Equal(2, lb.Items.Count)
-                                                                 lb.SelectedIndex = 1
-                                                                 FindButton(d, "OK").PerformClick()
-                                                             End Sub)
-                           GetCDInfo(r, answers)
-                           Assert.Single(answers.Seen)
-                       End Using
-                       Assert.Equal("Second Artist", Ctl(Of TextBox)(r, "txtCDArtist").Text)
-                       Assert.Equal("Second Album", Ctl(Of TextBox)(r, "txtCDTitle").Text)
-                       Assert.Equal(3, Rows(r).Items.Count)
+               Using answers As New DialogAnswerer()
+                   answers.Answer("Multiple Titles", Sub(d)
+                                                         Dim lb As ListBox = d.Controls.Find("LBQueryResults", True).Cast(Of ListBox)().First()
+                                                         Assert.Equal(2, lb.Items.Count)
+                                                         lb.SelectedIndex = 1
+                                                         FindButton(d, "OK").PerformClick()
+                                                     End Sub)
+                   GetCDInfo(r, answers)
+                   Assert.Single(answers.Seen)
+               End Using
+               Assert.Equal("Second Artist", Txt(r, "txtCDArtist"))
+               Assert.Equal("Second Album", Txt(r, "txtCDTitle"))
+               Assert.Equal(3, Rows(r).Items.Count)
                    End Sub)
     End Sub
 
@@ -161,18 +173,18 @@ Public Class RipTests
         MakeDisc(True, {"rock", "The Artist", "The Album"})
         File.Delete(Path.Combine(root, "freedb", "rock", DiscId))
         WithRipper(Sub(main, r)
-                       For Each withDatabase As Boolean In {True, False}
-                           If Not withDatabase Then Directory.Delete(Path.Combine(root, "freedb"), True)
-                           Using answers As New DialogAnswerer()
-                               GetCDInfo(r, answers)
-                               ' the advisory comes only for a disc the reachable database lacks
-                               Assert.Equal(If(withDatabase, 1, 0), answers.Seen.Count)
-                           End Using
-                           Assert.Contains(If(withDatabase, "No match for this CD was found.", "Error accessing Freedb,"), Log(r))
-                           Assert.Equal({"Track1", "Track2", "Track3"}, Rows(r).Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToArray())
-                           Assert.Equal("", Ctl(Of TextBox)(r, "txtCDArtist").Text)
-                           Assert.True(Ctl(Of Button)(r, "btnRipDisc").Enabled)
-                       Next
+               For Each withDatabase As Boolean In {True, False}
+                   If Not withDatabase Then Directory.Delete(Path.Combine(root, "freedb"), True)
+                   Using answers As New DialogAnswerer()
+                       GetCDInfo(r, answers)
+                       ' the advisory comes only for a disc the reachable database lacks
+                       Assert.Equal(If(withDatabase, 1, 0), answers.Seen.Count)
+                   End Using
+                   Assert.Contains(If(withDatabase, "No match for this CD was found.", "Error accessing Freedb,"), Log(r))
+                   Assert.Equal({"Track1", "Track2", "Track3"}, Column(r, 1))
+                   Assert.Equal("", Txt(r, "txtCDArtist"))
+                   Assert.True(Ctl(Of Button)(r, "btnRipDisc").Enabled)
+               Next
                    End Sub)
     End Sub
 
@@ -180,22 +192,22 @@ Public Class RipTests
     Public Sub EditTitleInPlaceNormalizeAndUncheck()
         MakeDisc(True, {"rock", "the ARTIST", "an album"})
         WithRipper(Sub(main, r)
-                       GetCDInfo(r)
-                       Dim lv As ListView = Rows(r)
-                       Dim editor As RR.Windows.Forms.ListViewExEdit = Ctl(Of RR.Windows.Forms.ListViewExEdit)(r, "ListViewExEdit1")
-                       ' the track-file column is not editable, the title column is
-                       Assert.False(editor.BeginEdit(lv.Items(1), 0))
-                       Assert.True(editor.BeginEdit(lv.Items(1), 1))
-                       editor.TextBox.Text = "my OWN title"
-                       CallPrivate(editor, "TextBox_KeyDown", editor.TextBox, New KeyEventArgs(Keys.Enter))
-                       Assert.Equal("my OWN title", lv.Items(1).SubItems(1).Text)
-                       Click(r, "btnNormalizeText_Click")
-                       Assert.Equal("The Artist", Ctl(Of TextBox)(r, "txtCDArtist").Text)
-                       Assert.Equal("An Album", Ctl(Of TextBox)(r, "txtCDTitle").Text)
-                       Assert.Equal({"First Song", "My Own Title", "Third Song"}, lv.Items.Cast(Of ListViewItem)().Select(Function(i) i.SubItems(1).Text).ToArray())
-                       lv.Items(2).Focused = True
-                       Click(r, "btnAudioCDItemUnCheck_Click")
-                       Assert.Equal({True, True, False}, lv.Items.Cast(Of ListViewItem)().Select(Function(i) i.Checked).ToArray())
+               GetCDInfo(r)
+               Dim lv As ListView = Rows(r)
+               Dim editor As RR.Windows.Forms.ListViewExEdit = Ctl(Of RR.Windows.Forms.ListViewExEdit)(r, "ListViewExEdit1")
+               ' the track-file column is not editable, the title column is
+               Assert.False(editor.BeginEdit(lv.Items(1), 0))
+               Assert.True(editor.BeginEdit(lv.Items(1), 1))
+               editor.TextBox.Text = "my OWN title"
+               CallPrivate(editor, "TextBox_KeyDown", editor.TextBox, New KeyEventArgs(Keys.Enter))
+               Assert.Equal("my OWN title", lv.Items(1).SubItems(1).Text)
+               Click(r, "btnNormalizeText_Click")
+               Assert.Equal("The Artist", Txt(r, "txtCDArtist"))
+               Assert.Equal("An Album", Txt(r, "txtCDTitle"))
+               Assert.Equal({"First Song", "My Own Title", "Third Song"}, Column(r, 1))
+               lv.Items(2).Focused = True
+               Click(r, "btnAudioCDItemUnCheck_Click")
+               Assert.Equal({True, True, False}, lv.Items.Cast(Of ListViewItem)().Select(Function(i) i.Checked).ToArray())
                    End Sub)
     End Sub
 
@@ -203,16 +215,16 @@ Public Class RipTests
     Public Sub SaveToAddsArtistAndYearTitleFolders()
         MakeDisc(True, {"rock", "AC/DC", "Live?"})
         WithRipper(Sub(main, r)
-                       GetCDInfo(r)
-                       Dim music As String = Path.Combine(root, "Music")
-                       SaveTo(r, music)
-                       Assert.Equal(music, Ctl(Of TextBox)(r, "txtTargetPath").Text)
-                       Ctl(Of CheckBox)(r, "chkCreateFolderForArtist").Checked = True
-                       Ctl(Of CheckBox)(r, "chkCreateFolderForCDTitle").Checked = True
-                       Ctl(Of CheckBox)(r, "chkPrefixTitleFolderWithYear").Checked = True
-                       Assert.Equal(music & "\AC-DC\2001 - Live", Ctl(Of TextBox)(r, "txtTargetPath").Text)
-                       Ctl(Of CheckBox)(r, "chkCreateFolderForArtist").Checked = False
-                       Assert.Equal(music & "\2001 - Live", Ctl(Of TextBox)(r, "txtTargetPath").Text)
+               GetCDInfo(r)
+               Dim music As String = Path.Combine(root, "Music")
+               SaveTo(r, music)
+               Assert.Equal(music, Txt(r, "txtTargetPath"))
+               Chk(r, "chkCreateFolderForArtist").Checked = True
+               Chk(r, "chkCreateFolderForCDTitle").Checked = True
+               Chk(r, "chkPrefixTitleFolderWithYear").Checked = True
+               Assert.Equal(music & "\AC-DC\2001 - Live", Txt(r, "txtTargetPath"))
+               Chk(r, "chkCreateFolderForArtist").Checked = False
+               Assert.Equal(music & "\2001 - Live", Txt(r, "txtTargetPath"))
                    End Sub)
     End Sub
 
@@ -231,31 +243,31 @@ Public Class RipTests
     Public Sub RipEncodesTagsKeepsWavesAndWritesPlaylist()
         MakeDisc(True, {"rock", "The Artist", "The Album"})
         WithRipper(Sub(main, r)
-                       GetCDInfo(r)
-                       Dim music As String = Path.Combine(root, "Music")
-                       SaveTo(r, music)
-                       Ctl(Of CheckBox)(r, "chkKeepWaveFiles").Checked = True
-                       Ctl(Of CheckBox)(r, "chkCreateM3uPlaylist").Checked = True
-                       Ctl(Of CheckBox)(r, "ChkAutoTagTracks").Checked = True
-                       Ctl(Of CheckBox)(r, "ChkAutoPrefixWithTrackNum").Checked = True
-                       Rip(r)
-                       Assert.Contains("Finished Ripping Track(s).", Log(r))
-                       Dim titles() As String = {"first SONG", "Second song", "Third song"}
-                       Dim secs() As Double = {2, 3, 1}
-                       For i As Integer = 0 To 2
-                           Dim name As String = Path.Combine(music, String.Format("{0:00}-{1}", i + 1, titles(i)))
-                           Dim tag As TagLib.Tag = CheckMp3(name & ".mp3", secs(i), 128)
-                           Assert.Equal("The Artist", tag.FirstPerformer)
-                           Assert.Equal("The Album", tag.Album)
-                           Assert.Equal(titles(i), tag.Title)
-                           Assert.Equal(CUInt(i + 1), tag.Track)
-                           Assert.Equal(2001UI, tag.Year)
-                           Assert.Equal("Rock", tag.FirstGenre)
-                           Assert.Equal(New FileInfo(Path.Combine(root, "cd", "D", "disc", String.Format("{0:00}.wav", i + 1))).Length, New FileInfo(name & ".wav").Length)
-                       Next
-                       Dim m3u() As String = File.ReadAllLines(Path.Combine(music, "The Artist - The Album.m3u")).Where(Function(l) l <> "").ToArray()
-                       Assert.Equal(3, m3u.Length)
-                       Assert.EndsWith("03-Third song.mp3", m3u(2))
+               GetCDInfo(r)
+               Dim music As String = Path.Combine(root, "Music")
+               SaveTo(r, music)
+               Chk(r, "chkKeepWaveFiles").Checked = True
+               Chk(r, "chkCreateM3uPlaylist").Checked = True
+               Chk(r, "ChkAutoTagTracks").Checked = True
+               Chk(r, "ChkAutoPrefixWithTrackNum").Checked = True
+               Rip(r)
+               Assert.Contains("Finished Ripping Track(s).", Log(r))
+               Dim titles() As String = {"first SONG", "Second song", "Third song"}
+               Dim secs() As Double = {2, 3, 1}
+               For i As Integer = 0 To 2
+                   Dim name As String = Path.Combine(music, String.Format("{0:00}-{1}", i + 1, titles(i)))
+                   Dim tag As TagLib.Tag = CheckMp3(name & ".mp3", secs(i), 128)
+                   Assert.Equal("The Artist", tag.FirstPerformer)
+                   Assert.Equal("The Album", tag.Album)
+                   Assert.Equal(titles(i), tag.Title)
+                   Assert.Equal(CUInt(i + 1), tag.Track)
+                   Assert.Equal(2001UI, tag.Year)
+                   Assert.Equal("Rock", tag.FirstGenre)
+                   Assert.Equal(New FileInfo(Path.Combine(root, "cd", "D", "disc", String.Format("{0:00}.wav", i + 1))).Length, New FileInfo(name & ".wav").Length)
+               Next
+               Dim m3u() As String = File.ReadAllLines(Path.Combine(music, "The Artist - The Album.m3u")).Where(Function(l) l <> "").ToArray()
+               Assert.Equal(3, m3u.Length)
+               Assert.EndsWith("03-Third song.mp3", m3u(2))
                    End Sub)
     End Sub
 
@@ -263,30 +275,30 @@ Public Class RipTests
     Public Sub RipWithoutAutoTagLeavesTagsOffAndStopCancels()
         MakeDisc(True, {"rock", "The Artist", "The Album"})
         WithRipper(Sub(main, r)
-                       GetCDInfo(r)
-                       Dim music As String = Path.Combine(root, "Music")
-                       SaveTo(r, music)
-                       Ctl(Of CheckBox)(r, "ChkAutoTagTracks").Checked = False
-                       Rows(r).Items(1).Checked = False
-                       Rows(r).Items(2).Checked = False
-                       Rip(r)
-                       Dim tag As TagLib.Tag = CheckMp3(Path.Combine(music, "first SONG.mp3"), 2, 128)
-                       Assert.Null(tag.Title)
-                       Assert.False(File.Exists(Path.Combine(music, "first SONG.wav")))
-                       ' Stop pressed while the first track is being compressed
-                       Rows(r).Items(0).Checked = False
-                       Rows(r).Items(1).Checked = True
-                       Dim status As TextBox = Ctl(Of TextBox)(r, "txtStatus")
-                       Dim stopper As EventHandler = Sub(s, e)
-                                                         If status.Text.EndsWith("Compressing: Second song ..." & vbCrLf) Then Ctl(Of Button)(r, "btnRipDisc").PerformClick()
-                                                     End Sub
-                       AddHandler status.TextChanged, stopper
-                       Rip(r)
-                       RemoveHandler status.TextChanged, stopper
-                       Assert.Contains("Stopping Rip...", Log(r))
-                       Assert.Contains("Rip Stopped.", Log(r))
-                       Assert.Equal({"first SONG.mp3"}, Directory.GetFiles(music).Select(Function(p) Path.GetFileName(p)).ToArray())
-                       Assert.Equal("Let 'er Rip!", Ctl(Of Button)(r, "btnRipDisc").Text)
+               GetCDInfo(r)
+               Dim music As String = Path.Combine(root, "Music")
+               SaveTo(r, music)
+               Chk(r, "ChkAutoTagTracks").Checked = False
+               Rows(r).Items(1).Checked = False
+               Rows(r).Items(2).Checked = False
+               Rip(r)
+               Dim tag As TagLib.Tag = CheckMp3(Path.Combine(music, "first SONG.mp3"), 2, 128)
+               Assert.Null(tag.Title)
+               Assert.False(File.Exists(Path.Combine(music, "first SONG.wav")))
+               ' Stop pressed while the first track is being compressed
+               Rows(r).Items(0).Checked = False
+               Rows(r).Items(1).Checked = True
+               Dim status As TextBox = Ctl(Of TextBox)(r, "txtStatus")
+               Dim stopper As EventHandler = Sub(s, e)
+                                                 If status.Text.EndsWith("Compressing: Second song ..." & vbCrLf) Then Ctl(Of Button)(r, "btnRipDisc").PerformClick()
+                                             End Sub
+               AddHandler status.TextChanged, stopper
+               Rip(r)
+               RemoveHandler status.TextChanged, stopper
+               Assert.Contains("Stopping Rip...", Log(r))
+               Assert.Contains("Rip Stopped.", Log(r))
+               Assert.Equal({"first SONG.mp3"}, Directory.GetFiles(music).Select(Function(p) Path.GetFileName(p)).ToArray())
+               Assert.Equal("Let 'er Rip!", Ctl(Of Button)(r, "btnRipDisc").Text)
                    End Sub)
     End Sub
 
@@ -294,34 +306,34 @@ Public Class RipTests
     Public Sub AdvancedSettingsAreUsedForTheNextRipAndKept()
         MakeDisc(True, {"rock", "The Artist", "The Album"})
         WithRipper(Sub(main, r)
-                       GetCDInfo(r)
-                       Dim music As String = Path.Combine(root, "Music")
-                       SaveTo(r, music)
-                       Using answers As New DialogAnswerer()
-                           answers.Answer("Mp3 Compression Settings", Sub(d)
-                                                                          d.Controls.Find("comboBoxBitRate", True)(0).Text = "192"
-                                                                          FindButton(d, "Apply").PerformClick()
-                                                                          FindButton(d, "Ok").PerformClick()
-                                                                      End Sub)
-                           Click(r, "btnAdvancedMp3Settings_Click")
-                           Assert.Single(answers.Seen)
-                       End Using
-                       Assert.Equal("192", Ctl(Of ComboBox)(r, "cboEasyBitRate").Text)
-                       Rows(r).Items(0).Checked = False
-                       Rows(r).Items(1).Checked = False
-                       Ctl(Of CheckBox)(r, "chkAutoEjectAfterRip").Checked = True
-                       Rip(r)
-                       CheckMp3(Path.Combine(music, "Third song.mp3"), 1, 192)
-                       ' auto-eject after the rip
-                       Assert.True(File.Exists(Path.Combine(root, "cd", "D", "ejected")))
-                       Using answers As New DialogAnswerer()
-                           answers.Press("save your current settings", "Yes")
-                           r.Close()
-                           Pump(100)
-                           Assert.Single(answers.Seen)
-                       End Using
-                       Dim ini As New IniFile(Path.Combine(GlbVars.GlbApplicationDataSettings, "Ripper.ini"))
-                       Assert.Equal("192", ini.GetString("Options", "BitRate", ""))
+               GetCDInfo(r)
+               Dim music As String = Path.Combine(root, "Music")
+               SaveTo(r, music)
+               Using answers As New DialogAnswerer()
+                   answers.Answer("Mp3 Compression Settings", Sub(d)
+                                                                  d.Controls.Find("comboBoxBitRate", True)(0).Text = "192"
+                                                                  FindButton(d, "Apply").PerformClick()
+                                                                  FindButton(d, "Ok").PerformClick()
+                                                              End Sub)
+                   Click(r, "btnAdvancedMp3Settings_Click")
+                   Assert.Single(answers.Seen)
+               End Using
+               Assert.Equal("192", Ctl(Of ComboBox)(r, "cboEasyBitRate").Text)
+               Rows(r).Items(0).Checked = False
+               Rows(r).Items(1).Checked = False
+               Chk(r, "chkAutoEjectAfterRip").Checked = True
+               Rip(r)
+               CheckMp3(Path.Combine(music, "Third song.mp3"), 1, 192)
+               ' auto-eject after the rip
+               Assert.True(File.Exists(Path.Combine(root, "cd", "D", "ejected")))
+               Using answers As New DialogAnswerer()
+                   answers.Press("save your current settings", "Yes")
+                   r.Close()
+                   Pump(100)
+                   Assert.Single(answers.Seen)
+               End Using
+               Dim ini As New IniFile(Path.Combine(GlbVars.GlbApplicationDataSettings, "Ripper.ini"))
+               Assert.Equal("192", ini.GetString("Options", "BitRate", ""))
                    End Sub)
     End Sub
 
@@ -329,14 +341,14 @@ Public Class RipTests
     Public Sub EjectAndLoadTheTray()
         MakeDisc(True, {"rock", "The Artist", "The Album"})
         WithRipper(Sub(main, r)
-                       Dim marker As String = Path.Combine(root, "cd", "D", "ejected")
-                       Click(r, "btnOpenDiscTray_Click")
-                       Assert.True(File.Exists(marker))
-                       Assert.Contains("Ejecting disc in drive D:", Log(r))
-                       Click(r, "btnCloseDiscTray_Click")
-                       Assert.False(File.Exists(marker))
-                       Assert.Contains("Disc loaded.", Log(r))
-                       Assert.True(Ctl(Of Button)(r, "btnRipDisc").Enabled)
+               Dim marker As String = Path.Combine(root, "cd", "D", "ejected")
+               Click(r, "btnOpenDiscTray_Click")
+               Assert.True(File.Exists(marker))
+               Assert.Contains("Ejecting disc in drive D:", Log(r))
+               Click(r, "btnCloseDiscTray_Click")
+               Assert.False(File.Exists(marker))
+               Assert.Contains("Disc loaded.", Log(r))
+               Assert.True(Ctl(Of Button)(r, "btnRipDisc").Enabled)
                    End Sub)
     End Sub
 
@@ -344,33 +356,33 @@ Public Class RipTests
     Public Sub CDPlayerPlaysStepsSeeksAndHighlightsTheLastTrack()
         MakeDisc(True, {"rock", "The Artist", "The Album"})
         WithRipper(Sub(main, r)
-                       GetCDInfo(r)
-                       Dim lv As ListView = Rows(r)
-                       Dim dev As DeviceController.CDDevice = GlbAppVars.dcCDDevice
-                       Dim lit As Func(Of Integer()) = Function() Enumerable.Range(0, 3).Where(Function(i) lv.Items(i).BackColor = Drawing.Color.LightBlue).ToArray()
-                       lv.Items(0).Focused = True
-                       Click(r, "btnAudioCDPlay_Click")
-                       Assert.Equal(DeviceController.CDDevice.PlayStatus.Playing, dev.Status)
-                       Assert.Equal(1, dev.CurrentTrack)
-                       Assert.Equal({0}, lit())
-                       Click(r, "btnAudioCDNext_Click")
-                       Assert.Equal(2, dev.CurrentTrack)
-                       Assert.Equal({1}, lit())
-                       Click(r, "btnAudioCDPrev_Click")
-                       Assert.Equal({0}, lit())
-                       Click(r, "btnAudioCDNext_Click")
-                       ' seek with the position bar: the end of track 2 moves play on to the last track
-                       Dim bar As TrackBar = Ctl(Of TrackBar)(r, "tbAudioProgress")
-                       CallPrivate(r, "tmrCDPlayerEvents_Tick", Nothing, EventArgs.Empty)
-                       Assert.Equal(3, bar.Maximum)
-                       bar.Value = 3
-                       CallPrivate(r, "tbAudioProgress_MouseUp", bar, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
-                       CallPrivate(r, "tmrCDPlayerEvents_Tick", Nothing, EventArgs.Empty)
-                       Assert.Equal(3, dev.CurrentTrack)
-                       Assert.Equal({2}, lit())
-                       Click(r, "btnAudioCDStop_Click")
-                       Assert.Equal(DeviceController.CDDevice.PlayStatus.ReadyToPlay, dev.Status)
-                       Assert.Empty(lit())
+               GetCDInfo(r)
+               Dim lv As ListView = Rows(r)
+               Dim dev As DeviceController.CDDevice = GlbAppVars.dcCDDevice
+               Dim lit As Func(Of Integer()) = Function() Enumerable.Range(0, 3).Where(Function(i) lv.Items(i).BackColor = Drawing.Color.LightBlue).ToArray()
+               lv.Items(0).Focused = True
+               Click(r, "btnAudioCDPlay_Click")
+               Assert.Equal(DeviceController.CDDevice.PlayStatus.Playing, dev.Status)
+               Assert.Equal(1, dev.CurrentTrack)
+               Assert.Equal({0}, lit())
+               Click(r, "btnAudioCDNext_Click")
+               Assert.Equal(2, dev.CurrentTrack)
+               Assert.Equal({1}, lit())
+               Click(r, "btnAudioCDPrev_Click")
+               Assert.Equal({0}, lit())
+               Click(r, "btnAudioCDNext_Click")
+               ' seek with the position bar: the end of track 2 moves play on to the last track
+               Dim bar As TrackBar = Ctl(Of TrackBar)(r, "tbAudioProgress")
+               CallPrivate(r, "tmrCDPlayerEvents_Tick", Nothing, EventArgs.Empty)
+               Assert.Equal(3, bar.Maximum)
+               bar.Value = 3
+               CallPrivate(r, "tbAudioProgress_MouseUp", bar, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+               CallPrivate(r, "tmrCDPlayerEvents_Tick", Nothing, EventArgs.Empty)
+               Assert.Equal(3, dev.CurrentTrack)
+               Assert.Equal({2}, lit())
+               Click(r, "btnAudioCDStop_Click")
+               Assert.Equal(DeviceController.CDDevice.PlayStatus.ReadyToPlay, dev.Status)
+               Assert.Empty(lit())
                    End Sub)
     End Sub
 
@@ -378,27 +390,27 @@ Public Class RipTests
     Public Sub OptionsAreKeptInRipperIniAndAskedAboutOnClose()
         MakeDisc(True)
         WithRipper(Sub(main, r)
-                       Using answers As New DialogAnswerer()
-                           answers.Press("save your current settings", "Yes")
-                           Ctl(Of CheckBox)(r, "chkCreateM3uPlaylist").Checked = True
-                           Ctl(Of CheckBox)(r, "chkKeepWaveFiles").Checked = True
-                           r.Close()
-                           Pump(100)
-                           Assert.Single(answers.Seen)
-                       End Using
-                       Dim again As frmRipAudioCD = Nothing
-                       Using answers As New DialogAnswerer()
-                           answers.Press("save your current settings", "No")
-                           again = OpenRipper(main)
-                           Assert.NotSame(r, again)
-                           Assert.True(Ctl(Of CheckBox)(again, "chkCreateM3uPlaylist").Checked)
-                           Assert.True(Ctl(Of CheckBox)(again, "chkKeepWaveFiles").Checked)
-                           Assert.False(Ctl(Of CheckBox)(again, "chkAutoEjectAfterRip").Checked)
-                           ' unchanged options close without the question
-                           again.Close()
-                           Pump(100)
-                           Assert.Empty(answers.Seen)
-                       End Using
+               Using answers As New DialogAnswerer()
+                   answers.Press("save your current settings", "Yes")
+                   Chk(r, "chkCreateM3uPlaylist").Checked = True
+                   Chk(r, "chkKeepWaveFiles").Checked = True
+                   r.Close()
+                   Pump(100)
+                   Assert.Single(answers.Seen)
+               End Using
+               Dim again As frmRipAudioCD = Nothing
+               Using answers As New DialogAnswerer()
+                   answers.Press("save your current settings", "No")
+                   again = OpenRipper(main)
+                   Assert.NotSame(r, again)
+                   Assert.True(Chk(again, "chkCreateM3uPlaylist").Checked)
+                   Assert.True(Chk(again, "chkKeepWaveFiles").Checked)
+                   Assert.False(Chk(again, "chkAutoEjectAfterRip").Checked)
+                   ' unchanged options close without the question
+                   again.Close()
+                   Pump(100)
+                   Assert.Empty(answers.Seen)
+               End Using
                    End Sub)
     End Sub
 
@@ -406,21 +418,21 @@ Public Class RipTests
     Public Sub TrackListToNotepadAndClipboardAndClearLog()
         MakeDisc(True, {"rock", "The Artist", "The Album"})
         WithRipper(Sub(main, r)
-                       GetCDInfo(r)
-                       Dim music As String = Path.Combine(root, "Music")
-                       SaveTo(r, music)
-                       Click(r, "btnGenerateTrackList_Click")
-                       Dim list As String = File.ReadAllText(Path.Combine(music, "TrackList.txt"))
-                       Assert.StartsWith("The Artist, The Album" & vbCrLf & "2001, Rock", list)
-                       Assert.Contains("2. Second song", list)
-                       Click(r, "tsmCopyDiscInfoToClipboard_Click")
-                       Assert.Equal(list.Replace(vbCrLf, vbLf).Trim(), Clipboard.GetText().Replace(vbCrLf, vbLf).Trim())
-                       Click(r, "btnClearLog_Click")
-                       Assert.Equal("Log cleared." & vbCrLf, Log(r))
-                       Pump(300)
-                       Dim host As String = File.ReadAllText(Path.Combine(root, "host.log"))
-                       Assert.Contains("notepad.exe", host)
-                       Assert.Contains("TrackList.txt", host)
+               GetCDInfo(r)
+               Dim music As String = Path.Combine(root, "Music")
+               SaveTo(r, music)
+               Click(r, "btnGenerateTrackList_Click")
+               Dim list As String = File.ReadAllText(Path.Combine(music, "TrackList.txt"))
+               Assert.StartsWith("The Artist, The Album" & vbCrLf & "2001, Rock", list)
+               Assert.Contains("2. Second song", list)
+               Click(r, "tsmCopyDiscInfoToClipboard_Click")
+               Assert.Equal(list.Replace(vbCrLf, vbLf).Trim(), Clipboard.GetText().Replace(vbCrLf, vbLf).Trim())
+               Click(r, "btnClearLog_Click")
+               Assert.Equal("Log cleared." & vbCrLf, Log(r))
+               Pump(300)
+               Dim host As String = File.ReadAllText(Path.Combine(root, "host.log"))
+               Assert.Contains("notepad.exe", host)
+               Assert.Contains("TrackList.txt", host)
                    End Sub)
     End Sub
 
