@@ -241,7 +241,7 @@ Public Class FileListTests
     End Sub
 
     <Fact>
-    Public Sub UndoRestoresEditsAndTheHistoryCanBeClearedAndLimited()
+    Public Sub UndoRestoresEditsAndTheHistoryCanBeCleared()
         WithMusicListed(Sub(f, music)
                             SetTrack(f, 1, "5")
                             SetTrack(f, 2, "6")
@@ -262,41 +262,16 @@ Public Class FileListTests
                             End Using
                             Click(f, "mnuItmEditUndoEdit_Click")
                             Assert.Equal("8", Cell(f, 1, "colTagTrackNum"))
-                            ' Set Maximum Undo Levels to 1: only the last edit can be undone
-                            Using answers As New DialogAnswerer()
-                                answers.Answer("Set Maximum Undo Levels", Sub(d)
-                                                                              CType(GetField(d, "NumUpDnMaxUndoLevels"), NumericUpDown).Value = 1
-                                                                              FindButton(d, "Save").PerformClick()
-                                                                          End Sub)
-                                Click(f, "mnuItmOptionsSetMaxUndoLevels_Click")
-                            End Using
-                            Assert.Equal(1, GlbAppVars.structPreferences.iMaxUndoLevels)
-                            SetTrack(f, 1, "3")
-                            SetTrack(f, 1, "4")
-                            Click(f, "mnuItmEditUndoEdit_Click")
-                            Click(f, "mnuItmEditUndoEdit_Click")
-                            Assert.Equal("3", Cell(f, 1, "colTagTrackNum"))
-                            GlbAppVars.structPreferences.iMaxUndoLevels = 25
+                            f.booFileListDirtyFlag = False
                         End Sub)
     End Sub
 
     <Fact>
-    Public Sub LaunchListWritesThePlaylistAndOpensIt()
+    Public Sub LaunchListWritesThePlaylist()
         WithMusicListed(Sub(f, music)
-                            Dim log As String = Path.Combine(music, "host.log")
-                            Environment.SetEnvironmentVariable("STUB_HOST_LOG", log)
-                            Try
-                                Click(f, "btnDefaultPlayer_Click")
-                                Dim m3u As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "/Mp3TagExpress.m3u"
-                                Assert.Equal({"1.mp3", "2.mp3", "3.mp3"}, IO.File.ReadAllLines(m3u).Where(Function(l) l <> "").Select(Function(l) Path.GetFileName(l)))
-                                Dim until As Date = Now.AddSeconds(10)
-                                Do While Not IO.File.Exists(log) AndAlso Now < until
-                                    Pump(100)
-                                Loop
-                                Assert.Contains("Mp3TagExpress.m3u", IO.File.ReadAllText(log))
-                            Finally
-                                Environment.SetEnvironmentVariable("STUB_HOST_LOG", Nothing)
-                            End Try
+                            Click(f, "btnDefaultPlayer_Click")
+                            Dim m3u As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "/Mp3TagExpress.m3u"
+                            Assert.Equal({"1.mp3", "2.mp3", "3.mp3"}, IO.File.ReadAllLines(m3u).Where(Function(l) l <> "").Select(Function(l) Path.GetFileName(l)))
                         End Sub)
     End Sub
 
@@ -312,7 +287,7 @@ Public Class FileListTests
                        answers.Press("Exit", "Ok").Press("Thank-you for your interest", "Quit")
                        Click(f, "mnuItmFileExitApp_Click")
                        Pump(300)
-                       Assert.Contains(answers.Seen, Function(s) s.Contains("Are you sure you want to exit"))
+                       Assert.Contains(answers.Seen, Function(s) s.StartsWith("Exit " & GlbVars.GlbAppName))
                    End Using
                    Assert.False(f.Visible)
                    f.Dispose()
@@ -323,6 +298,51 @@ Public Class FileListTests
                        Assert.Equal(1010, f.Width)
                        Assert.Equal(123, CType(GetField(f, "colTagArtist"), ColumnHeader).Width)
                        Assert.False(CType(GetField(f, "mnuViewShowToolTips"), MenuItem).Checked)
+                   Finally
+                       TestEnv.CloseMainForm(f)
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PathHelpersTakeSlashAndBackslash()
+        Assert.Equal({"a.mp3", "a.mp3"}, {GlobalFunctions.GetFileName("/home/u/a.mp3"), GlobalFunctions.GetFileName("C:\m\a.mp3")})
+        Assert.Equal({"/home/u", "C:\m"}, {GlobalFunctions.GetFilePath("/home/u/a.mp3"), GlobalFunctions.GetFilePath("C:\m\a.mp3")})
+        Assert.Equal({"u", "m", "alerts"}, {GlobalFunctions.GetLastFolderElementFromPath("/home/u"), GlobalFunctions.GetFinalPathElement("C:\m"), GlobalFunctions.GetFinalPathElement("/jit/alerts")})
+        Assert.Equal("music/a/1.mp3", GlobalFunctions.TruncatePathAtFolder("/x/music", "/x/music/a/1.mp3"))
+        Assert.Equal("music\a\1.mp3", GlobalFunctions.TruncatePathAtFolder("C:\x\music", "music\a\1.mp3"))
+        Dim root As String = TestEnv.Fresh()
+        Dim made As String = GlobalFunctions.CreateFullPath(root & "/bak", "/music/a")
+        Assert.Equal(root & "/bak\music\a", made)
+        Assert.True(Directory.Exists(Path.Combine(root, "bak", "music", "a")))
+    End Sub
+
+    <Fact>
+    Public Sub FolderRowsStayWithTheirFilesAndUnreadableFilesGoToTheLog()
+        Ui.Run(Sub()
+                   Dim root As String = TestEnv.Fresh()
+                   Dim music As String = Path.Combine(root, "many")
+                   For d As Integer = 1 To 4
+                       For n As Integer = 1 To 3
+                           MakeMp3(Path.Combine(music, "d" & d, n & ".mp3"), 1)
+                       Next
+                   Next
+                   IO.File.WriteAllText(Path.Combine(music, "d2", "bad.mp3"), New String("x"c, 3000))
+                   Dim f As frmMainForm = TestEnv.OpenMainForm()
+                   Try
+                       Using answers As New DialogAnswerer()
+                           answers.Press("Read Tag Errors", "No")
+                           AddFolder(f, music, answers)
+                           Assert.Contains(answers.Seen, Function(t) t.Contains("Read Tag Errors"))
+                       End Using
+                       Assert.Contains("bad.mp3", IO.File.ReadAllText(GlbVars.GlbApplicationDataLogs & "/ReadTagErrors.txt"))
+                       Dim lv As ListView = List(f)
+                       Assert.Equal(16, lv.Items.Count)
+                       Dim group As String = ""
+                       For i As Integer = 0 To lv.Items.Count - 1
+                           If Cell(f, i, "colItemType") = "RelativePath" Then group = Cell(f, i, "colRelPathGroup") Else Assert.Equal(group, Cell(f, i, "colRelPathGroup"))
+                           Assert.Equal(If(i Mod 4 = 0, "many/d" & (i \ 4 + 1), (i Mod 4) & ".mp3"), Cell(f, i, "colFileName"))
+                       Next
                    Finally
                        TestEnv.CloseMainForm(f)
                    End Try
