@@ -282,7 +282,8 @@ Public Class EditingTests
                          SelectRows(lv, "s.mp3")
                          InFolderDialog(f, "mnuContextMoveFolderContainingFiles_Click")
                      End Using
-                     Assert.Equal({"Music/bee.mp3", "Music/Cee/c.mp3", "Music/Title E.mp3", "Quarantine/Music/d.mp3", "Target/a.mp3", "Target/b.mp3", "Target/Eart/Ealb/e.mp3", "Target/Sub/s.mp3"},
+                     ' quarantine mirrors the file's whole folder path under the quarantine folder
+                     Assert.Equal({"Music/bee.mp3", "Music/Cee/c.mp3", "Music/Title E.mp3", "Quarantine" & folder & "/Music/d.mp3", "Target/a.mp3", "Target/b.mp3", "Target/Eart/Ealb/e.mp3", "Target/Sub/s.mp3"},
                                   FilesUnder(folder).Where(Function(p) p.EndsWith(".mp3")).ToArray())
                      Assert.Equal(folder & "\Music\Title E.mp3", Cell(Row(lv, "Title E.mp3"), "colFullFileName"))
                  End Sub)
