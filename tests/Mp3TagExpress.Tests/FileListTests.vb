@@ -267,6 +267,44 @@ Public Class FileListTests
     End Sub
 
     <Fact>
+    Public Sub MaximumUndoLevelsLimitTheHistory()
+        WithMusicListed(Sub(f, music)
+                            Using answers As New DialogAnswerer()
+                                answers.Answer("Set Maximum Undo Levels", Sub(d)
+                                                                              CType(d.Controls.Find("NumUpDnMaxUndoLevels", True)(0), NumericUpDown).Value = 2
+                                                                              FindButton(d, "Save").PerformClick()
+                                                                          End Sub)
+                                Click(f, "mnuItmOptionsSetMaxUndoLevels_Click")
+                            End Using
+                            Assert.Equal(2, GlbAppVars.structPreferences.iMaxUndoLevels)
+                            SetTrack(f, 1, "5")
+                            SetTrack(f, 2, "6")
+                            SetTrack(f, 1, "7")
+                            Click(f, "mnuItmEditUndoEdit_Click")
+                            Click(f, "mnuItmEditUndoEdit_Click")
+                            ' only the last two edits are kept
+                            Assert.Equal({"5", "2"}, {Cell(f, 1, "colTagTrackNum"), Cell(f, 2, "colTagTrackNum")})
+                            Assert.False(CType(GetField(f, "mnuItmEditUndoEdit"), MenuItem).Enabled)
+                            f.booFileListDirtyFlag = False
+                        End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub WithNoTagsOnlyAddsTheUntaggedFiles()
+        Ui.Run(Sub()
+                   Dim music As String = MakeMusic(TestEnv.Fresh())
+                   Dim f As frmMainForm = TestEnv.OpenMainForm()
+                   Try
+                       CType(GetField(f, "chkSkipTracksWithTags"), CheckBox).Checked = True
+                       AddFolder(f, music)
+                       Assert.Equal({"File|3.mp3||"}, Rows(f).Where(Function(r) r.StartsWith("File")).ToArray())
+                   Finally
+                       TestEnv.CloseMainForm(f)
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub LaunchListWritesThePlaylist()
         WithMusicListed(Sub(f, music)
                             Click(f, "btnDefaultPlayer_Click")
