@@ -305,6 +305,34 @@ Public Class FileListTests
     End Sub
 
     <Fact>
+    Public Sub AddFolderStopsWhenStopIsPressed()
+        Ui.Run(Sub()
+                   Dim music As String = Path.Combine(TestEnv.Fresh(), "many")
+                   For i As Integer = 1 To 30
+                       MakeMp3(Path.Combine(music, i.ToString("00") & ".mp3"), 0.2)
+                   Next
+                   Dim f As frmMainForm = TestEnv.OpenMainForm()
+                   Try
+                       Dim button As Button = CType(GetField(f, "btnPlaylistAddFolder"), Button)
+                       Using stopper As New Timer With {.Interval = 1}
+                           AddHandler stopper.Tick, Sub()
+                                                        If button.Text = "Stop!" Then
+                                                            stopper.Stop()
+                                                            Click(f, "btnPlaylistAddFolder_Click", button)
+                                                        End If
+                                                    End Sub
+                           stopper.Start()
+                           AddFolder(f, music)
+                       End Using
+                       Assert.InRange(Rows(f).Count(Function(r) r.StartsWith("File")), 1, 29)
+                       Assert.Equal("Add Folder", button.Text)
+                   Finally
+                       TestEnv.CloseMainForm(f)
+                   End Try
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub LaunchListWritesThePlaylist()
         WithMusicListed(Sub(f, music)
                             Click(f, "btnDefaultPlayer_Click")
