@@ -236,6 +236,32 @@ Public Class EditingTests
                  End Sub)
     End Sub
 
+    <Fact>
+    Public Sub AutoLookupStopsOnEsc()
+        WithMain(Sub(f, folder)
+                     Environment.SetEnvironmentVariable("STUB_HOST_LOG", Path.Combine(folder, "host.log"))
+                     GlbVars.GlbAppExecutionPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
+                     Try
+                         Dim lv = Load(f, folder, {"a.mp3", "A", "A", "A"}, {"b.mp3", "B", "B", "B"}, {"c.mp3", "C", "C", "C"})
+                         Using answers As New DialogAnswerer(), esc As New Timer With {.Interval = 20}
+                             answers.Press("Online Track Lookup Advisory", "Ok")
+                             AddHandler esc.Tick, Sub()
+                                                      If CBool(GetField(f, "m_booIsMusicIPLookingUpTracks")) Then
+                                                          esc.Stop()
+                                                          CallPrivate(f, "frmMainForm_KeyDown", f, New KeyEventArgs(Keys.Escape))
+                                                      End If
+                                                  End Sub
+                             esc.Start()
+                             CallPrivate(f, "mnuAutoLookupTagsForList_Click", f, EventArgs.Empty)
+                         End Using
+                         ' the first file was being looked up; the others never were
+                         Assert.Equal({"Unchanged", "Unchanged"}, {Cell(Row(lv, "b.mp3"), "colStatus"), Cell(Row(lv, "c.mp3"), "colStatus")})
+                     Finally
+                         Environment.SetEnvironmentVariable("STUB_HOST_LOG", Nothing)
+                     End Try
+                 End Sub)
+    End Sub
+
     ''' <summary>
     ''' Runs a handler that asks for a folder and answers OK on the folder already selected (the
     ''' program preselects its last target). Mono shows the same dialog form each time, so each
