@@ -21,23 +21,7 @@ Namespace Freedb
     End Class
 
     Public Class SiteCollection
-        Private m_Items As New List(Of Site)
-
-        Public Sub Add(ByVal item As Site)
-            m_Items.Add(item)
-        End Sub
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return m_Items.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As Site
-            Get
-                Return m_Items(index)
-            End Get
-        End Property
+        Inherits List(Of Site)
     End Class
 
     ''' <summary>One disc found by a query.</summary>
@@ -67,36 +51,14 @@ Namespace Freedb
     End Interface
 
     Public Class QueryResultCollection
-        Implements IEnumerable
+        Inherits List(Of QueryResult)
 
-        Private m_Items As New List(Of QueryResult)
-
-        Public Sub Add(ByVal item As QueryResult)
-            m_Items.Add(item)
-        End Sub
-
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return m_Items.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal index As Integer) As QueryResult
-            Get
-                Return m_Items(index)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IQueryResultEnumerator
-            Return New QueryResultEnumerator(m_Items)
-        End Function
-
-        Private Function GetObjectEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return New QueryResultEnumerator(m_Items)
+        Public Shadows Function GetEnumerator() As IQueryResultEnumerator
+            Return New QueryResultEnumerator(Me)
         End Function
 
         Private Class QueryResultEnumerator
-            Implements IQueryResultEnumerator, IEnumerator
+            Implements IQueryResultEnumerator
 
             Private m_List As List(Of QueryResult)
             Private m_Index As Integer = -1
@@ -111,18 +73,12 @@ Namespace Freedb
                 End Get
             End Property
 
-            Private ReadOnly Property CurrentObject() As Object Implements IEnumerator.Current
-                Get
-                    Return m_List(m_Index)
-                End Get
-            End Property
-
-            Public Function MoveNext() As Boolean Implements IQueryResultEnumerator.MoveNext, IEnumerator.MoveNext
+            Public Function MoveNext() As Boolean Implements IQueryResultEnumerator.MoveNext
                 If m_Index < m_List.Count Then m_Index += 1
                 Return m_Index < m_List.Count
             End Function
 
-            Public Sub Reset() Implements IQueryResultEnumerator.Reset, IEnumerator.Reset
+            Public Sub Reset() Implements IQueryResultEnumerator.Reset
                 m_Index = -1
             End Sub
         End Class
