@@ -59,17 +59,7 @@ Public Class EditingTests
 
     ''' <summary>Runs a test body with a fresh data folder and the main window open.</summary>
     Private Shared Sub WithMain(ByVal body As Action(Of frmMainForm, String))
-        Ui.Run(Sub()
-                   Dim folder As String = TestEnv.Fresh()
-                   Dim f As frmMainForm = TestEnv.OpenMainForm()
-                   Try
-                       body(f, folder)
-                   Finally
-                       ' the edits are left unsaved on purpose: close without the unsaved-changes question
-                       f.booFileListDirtyFlag = False
-                       TestEnv.CloseMainForm(f)
-                   End Try
-               End Sub)
+        TestEnv.WithMainForm(body)
     End Sub
 
     <Fact>

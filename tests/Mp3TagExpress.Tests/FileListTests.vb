@@ -51,16 +51,11 @@ Public Class FileListTests
 
     ''' <summary>Fresh data folder and music, main window open with the music added; body runs, window closes.</summary>
     Friend Shared Sub WithMusicListed(ByVal body As Action(Of frmMainForm, String))
-        Ui.Run(Sub()
-                   Dim music As String = MakeMusic(TestEnv.Fresh())
-                   Dim f As frmMainForm = TestEnv.OpenMainForm()
-                   Try
-                       AddFolder(f, music)
-                       body(f, music)
-                   Finally
-                       TestEnv.CloseMainForm(f)
-                   End Try
-               End Sub)
+        TestEnv.WithMainForm(Sub(f, folder)
+                                 Dim music As String = MakeMusic(folder)
+                                 AddFolder(f, music)
+                                 body(f, music)
+                             End Sub)
     End Sub
 
     Private Shared ReadOnly Listed As String() = {"RelativePath|music/a||", "File|1.mp3|Art One|Title One", "File|2.mp3|Art Two|Title Two", "RelativePath|music/b||", "File|3.mp3||"}
@@ -262,7 +257,6 @@ Public Class FileListTests
                             End Using
                             Click(f, "mnuItmEditUndoEdit_Click")
                             Assert.Equal("8", Cell(f, 1, "colTagTrackNum"))
-                            f.booFileListDirtyFlag = False
                         End Sub)
     End Sub
 
@@ -285,23 +279,17 @@ Public Class FileListTests
                             ' only the last two edits are kept
                             Assert.Equal({"5", "2"}, {Cell(f, 1, "colTagTrackNum"), Cell(f, 2, "colTagTrackNum")})
                             Assert.False(CType(GetField(f, "mnuItmEditUndoEdit"), MenuItem).Enabled)
-                            f.booFileListDirtyFlag = False
                         End Sub)
     End Sub
 
     <Fact>
     Public Sub WithNoTagsOnlyAddsTheUntaggedFiles()
-        Ui.Run(Sub()
-                   Dim music As String = MakeMusic(TestEnv.Fresh())
-                   Dim f As frmMainForm = TestEnv.OpenMainForm()
-                   Try
-                       CType(GetField(f, "chkSkipTracksWithTags"), CheckBox).Checked = True
-                       AddFolder(f, music)
-                       Assert.Equal({"File|3.mp3||"}, Rows(f).Where(Function(r) r.StartsWith("File")).ToArray())
-                   Finally
-                       TestEnv.CloseMainForm(f)
-                   End Try
-               End Sub)
+        TestEnv.WithMainForm(Sub(f, folder)
+                                 Dim music As String = MakeMusic(folder)
+                                 CType(GetField(f, "chkSkipTracksWithTags"), CheckBox).Checked = True
+                                 AddFolder(f, music)
+                                 Assert.Equal({"File|3.mp3||"}, Rows(f).Where(Function(r) r.StartsWith("File")).ToArray())
+                             End Sub)
     End Sub
 
     <Fact>

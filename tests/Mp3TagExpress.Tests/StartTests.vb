@@ -4,20 +4,14 @@ Public Class StartTests
 
     <Fact>
     Public Sub MainWindowStartsWithTitleFoldersAndPreferences()
-        Ui.Run(Sub()
-                   TestEnv.Fresh()
-                   Dim f As frmMainForm = TestEnv.OpenMainForm()
-                   Try
-                       Assert.Equal("MP3 Tag Express 3.4.0", f.Text)
-                       Assert.True(Directory.Exists(GlbVars.GlbApplicationDataSettings))
-                       Assert.True(Directory.Exists(GlbVars.GlbApplicationDataLogs))
-                       ' "I Agree" on the first-run EULA is kept in the preferences
-                       Dim ini As New IniFile(GlbVars.GlbApplicationDataSettings & "\" & Preferences.strUserPrefIniFile)
-                       Assert.False(ini.GetBoolean("Dialogs", "DisplayEULA", True))
-                   Finally
-                       TestEnv.CloseMainForm(f)
-                   End Try
-               End Sub)
+        TestEnv.WithMainForm(Sub(f, folder)
+                                 Assert.Equal("MP3 Tag Express 3.4.0", f.Text)
+                                 Assert.True(Directory.Exists(GlbVars.GlbApplicationDataSettings))
+                                 Assert.True(Directory.Exists(GlbVars.GlbApplicationDataLogs))
+                                 ' "I Agree" on the first-run EULA is kept in the preferences
+                                 Dim ini As New IniFile(GlbVars.GlbApplicationDataSettings & "\" & Preferences.strUserPrefIniFile)
+                                 Assert.False(ini.GetBoolean("Dialogs", "DisplayEULA", True))
+                             End Sub)
     End Sub
 
     <Fact>

@@ -42,10 +42,29 @@ Public Module TestEnv
         answers.Press("Quanrantine", "Skip").Press("Online Help Advise", "Ok")
     End Sub
 
-    ''' <summary>Closes the main window without the exit questions, so the next test starts anew.</summary>
+    ''' <summary>
+    ''' On the UI thread: a fresh data folder, the main window open, the body, then the window
+    ''' closed; the body gets the window and the folder.
+    ''' </summary>
+    Public Sub WithMainForm(ByVal body As Action(Of frmMainForm, String))
+        Ui.Run(Sub()
+                   Dim folder As String = Fresh()
+                   Dim f As frmMainForm = OpenMainForm()
+                   Try
+                       body(f, folder)
+                   Finally
+                       CloseMainForm(f)
+                   End Try
+               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Closes the main window answering the exit questions (edits left unsaved are dropped), so
+    ''' the next test starts anew.
+    ''' </summary>
     Public Sub CloseMainForm(ByVal f As frmMainForm)
         Using answers As New DialogAnswerer()
-            answers.Press("Exit", "Ok").Press("Thank-you for your interest", "Quit")
+            answers.Press("un-saved changes", "Yes").Press("Exit", "Ok").Press("Thank-you for your interest", "Quit")
             f.Close()
             Pump(300)
         End Using
