@@ -236,7 +236,7 @@ Partial Public Class frmMainForm
                     ' Collection is 1-based. The album is set only when the group's first item is
                     ' a RelativePath row.
                     If colItems(1).SubItems(GetListViewColIdx(ListViewPlayList, "colItemType")).Text = "RelativePath" Then
-                        strPath = Split(CStr(objItem.SubItems(GetListViewColIdx(ListViewPlayList, "colRelPathGroup")).Text), "\")
+                        strPath = CStr(objItem.SubItems(GetListViewColIdx(ListViewPlayList, "colRelPathGroup")).Text).Split("\"c, "/"c)
                         ' The last path segment is used, so "Artist\Album" gives "Album".
                         strAlbum = strPath(strPath.Length - 1)
 

@@ -553,8 +553,8 @@ EndMusicIPLookup:
         'Make Copy of the Original Item
         objUndoItem = CType(objItem.Clone(), System.Windows.Forms.ListViewItem)
 
-        ' Set the Index of the item so that it can be rolled back to the same place
-        objUndoItem.Tag = objItem.Index
+        ' Keep the row itself so that it can be rolled back into the same row, wherever it has moved
+        objUndoItem.Tag = objItem
 
         ' Add copy to the Undo stack
         stackUndo.Push(objUndoItem)

@@ -49,15 +49,15 @@ Partial Public Class frmMainForm
             lvi = CType(Me.stackUndo.Pop(), ListViewItem)
 
             ' Perform final rename here...
-            Dim strFullFileName As String = ListViewPlayList.Items().Item(lvi.Tag).SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text()
+            Dim strFullFileName As String = CType(lvi.Tag, ListViewItem).SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text()
             '---
             Dim strNewFileName As String = lvi.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text()
 
             Dim iLVColLoop As Integer
             For iLVColLoop = 0 To ListViewPlayList.Columns.Count - 1
-                ' Lvi.Tag is used as the row index, and the snapshot must have a subitem for every
-                ' column.
-                ListViewPlayList.Items.Item(lvi.Tag).SubItems(iLVColLoop).Text = lvi.SubItems(iLVColLoop).Text
+                ' Lvi.Tag is the row the snapshot was taken of, and the snapshot must have a subitem
+                ' for every column.
+                CType(lvi.Tag, ListViewItem).SubItems(iLVColLoop).Text = lvi.SubItems(iLVColLoop).Text
             Next
 
             ' The list row already shows the snapshot name, so the file on disk is moved from its
@@ -99,7 +99,7 @@ Partial Public Class frmMainForm
 
         ' maximum undo levels exceeded check
 
-        If stackUndoElements.Count = GlbAppVars.structPreferences.iMaxUndoLevels Then
+        If GlbAppVars.structPreferences.iMaxUndoLevels > 0 AndAlso stackUndoElements.Count = GlbAppVars.structPreferences.iMaxUndoLevels Then
             ' have to reset queue(stack), after finding out how many items that we must remove
             ' remaining undo elements count in bottom of stack will be changed after pop list is popped out
             Dim stackPopList As Stack

@@ -70,6 +70,7 @@ Partial Public Class frmMainForm
         rectWorkingArea = Screen.GetWorkingArea(rectWorkingArea) 'Gets the working area
 
         'Loads the form positions and window states from the user preferences...
+        Me.StartPosition = FormStartPosition.Manual
         Me.Left = GlbAppVars.structAppWindowPreferences.ifrmMainFormLeft
         Me.Top = GlbAppVars.structAppWindowPreferences.ifrmMainFormTop
         ' A width of zero or less means there is no saved layout. For example, a 1920-pixel-wide
@@ -465,6 +466,7 @@ Partial Public Class frmMainForm
     Private Sub btnAudioPlayBackHide_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAudioPlayBackHide.Click
         ShowAudioPanel(False)
         mnuViewAudioPlayback.Checked = False
+        GlbAppVars.structPreferences.booViewOptionShowAudioPanel = False
     End Sub
 
     ''' <summary>

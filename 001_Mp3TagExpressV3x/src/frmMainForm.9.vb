@@ -484,7 +484,7 @@ Partial Public Class frmMainForm
                 Application.DoEvents()
 
                 ' Loop thru main list to find RelativePaths that have only 1 item in it (from above "Reading" types added above) and remove that from the ListView
-                For Each item As ListViewItem In ListViewPlayList.Items
+                For Each item As ListViewItem In New ArrayList(ListViewPlayList.Items)
                     If item.SubItems(GetListViewColIdx(ListViewPlayList, "colItemType")).Text = "RelativePath" Then
                         Dim colItemsInGroup As Collection = New Collection
                         colItemsInGroup = GroupListViewItems(ListViewPlayList, item.SubItems(GetListViewColIdx(ListViewPlayList, "colRelPathGroup")).Text, True, False)

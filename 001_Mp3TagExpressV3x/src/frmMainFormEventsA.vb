@@ -508,7 +508,7 @@ Partial Public Class frmMainForm
             '1) Iterate through all top level items
             '2) If the relative path, substitute GroupListViewItems function to check if more than one item in the the relative path 
             '   group contains the same rel path
-            For Each objListViewItem In ListViewPlayList.Items
+            For Each objListViewItem In New ArrayList(ListViewPlayList.Items)
                 If objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colItemType")).Text = "RelativePath" Then
                     Dim objLvwGroup As New Collection
                     objLvwGroup = GroupListViewItems(ListViewPlayList, objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colRelPathGroup")).Text, True, False)

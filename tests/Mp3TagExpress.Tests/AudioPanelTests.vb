@@ -21,11 +21,16 @@ Public Class AudioPanelTests
                CallPrivate(f, "mnuViewAudioLooping_Click", Nothing, EventArgs.Empty)
                Assert.False(Ctl(Of CheckBox)(f, "chkLoopAudio").Visible)
                CallPrivate(f, "mnuViewAudioLooping_Click", Nothing, EventArgs.Empty)
+               Assert.True(GlbAppVars.structPreferences.booViewOptionShowAudioPanel)
+               ' the panel's own Hide button hides it for the next start too
+               CallPrivate(f, "btnAudioPlayBackHide_Click", Nothing, EventArgs.Empty)
+               Assert.False(Ctl(Of Panel)(f, "pnlAudioPlayback").Visible)
+               Assert.False(Ctl(Of MenuItem)(f, "mnuViewAudioPlayback").Checked)
                    Finally
                TestEnv.CloseMainForm(f)
                    End Try
                    Dim ini As New IniFile(GlbVars.GlbApplicationDataSettings & "\" & Preferences.strUserPrefIniFile)
-                   Assert.True(ini.GetBoolean("ViewOptions", "ViewOptionShowAudioPanel", False))
+                   Assert.False(ini.GetBoolean("ViewOptions", "ViewOptionShowAudioPanel", True))
                    Assert.True(ini.GetBoolean("ViewOptions", "ShowAudioLoopingControls", False))
                End Sub)
     End Sub

@@ -13,8 +13,9 @@ Public Class EditingTests
             TestMedia.MakeMp3(Path.Combine(folder, "Music", d(0).Replace("\", "/")), CDbl(If(d.Length > 5, d(5), "0.3")), artist:=d(1), album:=d(2), title:=d(3),
                               track:=CInt(If(d.Length > 4, d(4), "0")), year:=2001, genre:="Rock")
             Dim full As String = folder & "\Music\" & d(0)
-            If group <> "Music" & GetFilePath("\" & d(0)) Then
-                group = "Music" & GetFilePath("\" & d(0))
+            ' the folder rows' paths are written with "/" here, as Add Folder writes them
+            If group <> "Music" & GetFilePath("/" & d(0).Replace("\", "/")) Then
+                group = "Music" & GetFilePath("/" & d(0).Replace("\", "/"))
                 CallPrivate(f, "AddFileToFileList", True, group, full, False)
             End If
             CallPrivate(f, "AddFileToFileList", False, group, full, False)

@@ -257,6 +257,16 @@ Public Class FileListTests
                             End Using
                             Click(f, "mnuItmEditUndoEdit_Click")
                             Assert.Equal("8", Cell(f, 1, "colTagTrackNum"))
+                            ' Undo after a sort restores the edited row where it now is, and no other
+                            SetTrack(f, 1, "9")
+                            CallPrivate(f, "ListViewPlayList_ColumnClick", List(f), New ColumnClickEventArgs(GlobalFunctions.GetListViewColIdx(List(f), "colTagTitle")))
+                            Using answers As New DialogAnswerer()
+                                answers.Answer("", Sub(d) d.Close())
+                                Click(f, "mnuItmEditUndoEdit_Click")
+                                Assert.Empty(answers.Seen)
+                            End Using
+                            Assert.Equal(Listed.OrderBy(Function(r) r), Rows(f).OrderBy(Function(r) r))
+                            Assert.Equal("8", Cell(f, Array.IndexOf(Rows(f), Listed(1)), "colTagTrackNum"))
                         End Sub)
     End Sub
 
@@ -279,6 +289,15 @@ Public Class FileListTests
                             ' only the last two edits are kept
                             Assert.Equal({"5", "2"}, {Cell(f, 1, "colTagTrackNum"), Cell(f, 2, "colTagTrackNum")})
                             Assert.False(CType(GetField(f, "mnuItmEditUndoEdit"), MenuItem).Enabled)
+                            ' 0 keeps every edit
+                            GlbAppVars.structPreferences.iMaxUndoLevels = 0
+                            SetTrack(f, 1, "6")
+                            SetTrack(f, 2, "7")
+                            SetTrack(f, 1, "8")
+                            For i As Integer = 1 To 3
+                                Click(f, "mnuItmEditUndoEdit_Click")
+                            Next
+                            Assert.Equal({"5", "2"}, {Cell(f, 1, "colTagTrackNum"), Cell(f, 2, "colTagTrackNum")})
                         End Sub)
     End Sub
 
@@ -286,9 +305,13 @@ Public Class FileListTests
     Public Sub WithNoTagsOnlyAddsTheUntaggedFiles()
         TestEnv.WithMainForm(Sub(f, folder)
                                  Dim music As String = MakeMusic(folder)
+                                 MakeMp3(Path.Combine(music, "aa", "4.mp3"), 1, 128, False, "Art Four", "Alb AA", "Title Four", 4, 2004, "Pop")
                                  CType(GetField(f, "chkSkipTracksWithTags"), CheckBox).Checked = True
                                  AddFolder(f, music)
-                                 Assert.Equal({"File|3.mp3||"}, Rows(f).Where(Function(r) r.StartsWith("File")).ToArray())
+                                 ' the two tagged folders in a row leave no empty folder row
+                                 Assert.Equal({"RelativePath|music/b||", "File|3.mp3||"}, Rows(f))
+                                 Click(f, "mnuViewRefresh_Click")
+                                 Assert.Equal({"RelativePath|music/b||", "File|3.mp3||"}, Rows(f))
                              End Sub)
     End Sub
 
@@ -335,6 +358,7 @@ Public Class FileListTests
                    TestEnv.Fresh()
                    Dim f As frmMainForm = TestEnv.OpenMainForm()
                    f.Width = 1010
+                   f.Location = New Drawing.Point(40, 30)
                    CType(GetField(f, "colTagArtist"), ColumnHeader).Width = 123
                    Click(f, "mnuViewShowToolTips_Click")
                    Using answers As New DialogAnswerer()
@@ -350,6 +374,7 @@ Public Class FileListTests
                    f = TestEnv.OpenMainForm()
                    Try
                        Assert.Equal(1010, f.Width)
+                       Assert.Equal(New Drawing.Point(40, 30), f.Location)
                        Assert.Equal(123, CType(GetField(f, "colTagArtist"), ColumnHeader).Width)
                        Assert.False(CType(GetField(f, "mnuViewShowToolTips"), MenuItem).Checked)
                    Finally
