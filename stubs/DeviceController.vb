@@ -22,7 +22,9 @@ Namespace DeviceController
         Private m_Playing As Boolean = False
         Private m_TrackSeconds() As Double = New Double() {}
 
+        ''' <summary>Opens the first CD drive, so a disc there is ready to play at track 1.</summary>
         Public Sub New()
+            ChangeDrive(0)
         End Sub
 
         ''' <summary>

@@ -47,6 +47,7 @@ Namespace RR.Windows.Forms
         Private m_EditItem As ListViewItem
         Private m_EditColumn As Integer = -1
         Private m_JustSelected As ListViewItem
+        Private m_LabelEdit As Boolean
 
         Public Sub New(container As IContainer)
             If container IsNot Nothing Then container.Add(Me)
@@ -115,10 +116,16 @@ Namespace RR.Windows.Forms
                     m_ListView.Controls.Remove(m_TextBox)
                     m_ListView.Controls.Remove(m_Button)
                     m_ListView.Cursor = m_DefaultCursor
+                    m_ListView.LabelEdit = m_LabelEdit
                 End If
                 m_ListView = value
                 If value IsNot Nothing Then
                     m_DefaultCursor = value.Cursor
+                    ' This editor does the editing while attached: the list's own label editor,
+                    ' which a click on a selected row would also start, would take the focus from
+                    ' the box and close it.
+                    m_LabelEdit = value.LabelEdit
+                    value.LabelEdit = False
                     value.Controls.Add(m_TextBox)
                     value.Controls.Add(m_Button)
                     AddHandler value.MouseDown, AddressOf ListView_MouseDown

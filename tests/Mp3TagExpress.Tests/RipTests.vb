@@ -201,10 +201,20 @@ Public Class RipTests
                editor.TextBox.Text = "my OWN title"
                CallPrivate(editor, "TextBox_KeyDown", editor.TextBox, New KeyEventArgs(Keys.Enter))
                Assert.Equal("my OWN title", lv.Items(1).SubItems(1).Text)
+               ' a real click selects a row, the next click on its title edits it, and Enter commits
+               Dim title As Drawing.Rectangle = lv.Items(0).SubItems(1).Bounds
+               Dim point As Drawing.Point = lv.PointToScreen(New Drawing.Point(title.Left + 20, title.Top + title.Height \ 2))
+               RealInput(point)
+               Pump(SystemInformation.DoubleClickTime)
+               RealInput(point)
+               Assert.Same(lv.Items(0), editor.EditItem)
+               editor.TextBox.Text = "clicked TITLE"
+               RealInput(point, &HFF0DUL)
+               Assert.Equal("clicked TITLE", lv.Items(0).SubItems(1).Text)
                Click(r, "btnNormalizeText_Click")
                Assert.Equal("The Artist", Txt(r, "txtCDArtist"))
                Assert.Equal("An Album", Txt(r, "txtCDTitle"))
-               Assert.Equal({"First Song", "My Own Title", "Third Song"}, Column(r, 1))
+               Assert.Equal({"Clicked Title", "My Own Title", "Third Song"}, Column(r, 1))
                lv.Items(2).Focused = True
                Click(r, "btnAudioCDItemUnCheck_Click")
                Assert.Equal({True, True, False}, lv.Items.Cast(Of ListViewItem)().Select(Function(i) i.Checked).ToArray())
@@ -360,6 +370,12 @@ Public Class RipTests
                Dim lv As ListView = Rows(r)
                Dim dev As DeviceController.CDDevice = GlbAppVars.dcCDDevice
                Dim lit As Func(Of Integer()) = Function() Enumerable.Range(0, 3).Where(Function(i) lv.Items(i).BackColor = Drawing.Color.LightBlue).ToArray()
+               ' before the first Play: Stop does nothing, Next plays on from track 1
+               Click(r, "btnAudioCDStop_Click")
+               Click(r, "btnAudioCDNext_Click")
+               Assert.Equal(2, dev.CurrentTrack)
+               Assert.Equal({1}, lit())
+               Click(r, "btnAudioCDStop_Click")
                lv.Items(0).Focused = True
                Click(r, "btnAudioCDPlay_Click")
                Assert.Equal(DeviceController.CDDevice.PlayStatus.Playing, dev.Status)

@@ -48,6 +48,31 @@ Public Module Ui
         Loop While Now < until
     End Sub
 
+    Private Declare Function XOpenDisplay Lib "libX11.so.6" (ByVal name As IntPtr) As IntPtr
+    Private Declare Function XCloseDisplay Lib "libX11.so.6" (ByVal display As IntPtr) As Integer
+    Private Declare Function XKeysymToKeycode Lib "libX11.so.6" (ByVal display As IntPtr, ByVal keysym As ULong) As Byte
+    Private Declare Function XTestFakeMotionEvent Lib "libXtst.so.6" (ByVal display As IntPtr, ByVal screen As Integer, ByVal x As Integer, ByVal y As Integer, ByVal delay As ULong) As Integer
+    Private Declare Function XTestFakeButtonEvent Lib "libXtst.so.6" (ByVal display As IntPtr, ByVal button As UInteger, ByVal press As Integer, ByVal delay As ULong) As Integer
+    Private Declare Function XTestFakeKeyEvent Lib "libXtst.so.6" (ByVal display As IntPtr, ByVal keycode As UInteger, ByVal press As Integer, ByVal delay As ULong) As Integer
+
+    ''' <summary>
+    ''' Real input through the X server (XTest), as a user's mouse and keyboard give it: a left
+    ''' click at a screen point when keysym is 0, else a press of that key; then pumps messages.
+    ''' </summary>
+    Public Sub RealInput(ByVal screenPoint As Drawing.Point, Optional ByVal keysym As ULong = 0)
+        Dim d As IntPtr = XOpenDisplay(IntPtr.Zero)
+        If keysym = 0 Then
+            XTestFakeMotionEvent(d, -1, screenPoint.X, screenPoint.Y, 0)
+            XTestFakeButtonEvent(d, 1, 1, 0)
+            XTestFakeButtonEvent(d, 1, 0, 0)
+        Else
+            XTestFakeKeyEvent(d, XKeysymToKeycode(d, keysym), 1, 0)
+            XTestFakeKeyEvent(d, XKeysymToKeycode(d, keysym), 0, 0)
+        End If
+        XCloseDisplay(d)
+        Pump(300)
+    End Sub
+
     ''' <summary>The text a Mono message box shows, or the form's caption for other forms.</summary>
     Public Function DialogText(ByVal f As Form) As String
         Dim fld As FieldInfo = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
