@@ -204,12 +204,12 @@ Public Class RipTests
                ' a real click selects a row, the next click on its title edits it, and Enter commits
                Dim title As Drawing.Rectangle = lv.Items(0).SubItems(1).Bounds
                Dim point As Drawing.Point = lv.PointToScreen(New Drawing.Point(title.Left + 20, title.Top + title.Height \ 2))
-               RealInput(point)
+               RealClick(point)
                Pump(SystemInformation.DoubleClickTime)
-               RealInput(point)
+               RealClick(point)
                Assert.Same(lv.Items(0), editor.EditItem)
                editor.TextBox.Text = "clicked TITLE"
-               RealInput(point, &HFF0DUL)
+               RealKey(&HFF0DUL)
                Assert.Equal("clicked TITLE", lv.Items(0).SubItems(1).Text)
                Click(r, "btnNormalizeText_Click")
                Assert.Equal("The Artist", Txt(r, "txtCDArtist"))

@@ -55,20 +55,28 @@ Public Module Ui
     Private Declare Function XTestFakeButtonEvent Lib "libXtst.so.6" (ByVal display As IntPtr, ByVal button As UInteger, ByVal press As Integer, ByVal delay As ULong) As Integer
     Private Declare Function XTestFakeKeyEvent Lib "libXtst.so.6" (ByVal display As IntPtr, ByVal keycode As UInteger, ByVal press As Integer, ByVal delay As ULong) As Integer
 
-    ''' <summary>
-    ''' Real input through the X server (XTest), as a user's mouse and keyboard give it: a left
-    ''' click at a screen point when keysym is 0, else a press of that key; then pumps messages.
-    ''' </summary>
-    Public Sub RealInput(ByVal screenPoint As Drawing.Point, Optional ByVal keysym As ULong = 0)
+    ''' <summary>A real left click at a screen point, through the X server (XTest) as a user's mouse gives it.</summary>
+    Public Sub RealClick(ByVal screenPoint As Drawing.Point)
+        RealInput(Sub(d)
+                      XTestFakeMotionEvent(d, -1, screenPoint.X, screenPoint.Y, 0)
+                      XTestFakeButtonEvent(d, 1, 1, 0)
+                      XTestFakeButtonEvent(d, 1, 0, 0)
+                  End Sub)
+    End Sub
+
+    ''' <summary>A real press of the key with this X keysym, through the X server (XTest).</summary>
+    Public Sub RealKey(ByVal keysym As ULong)
+        RealInput(Sub(d)
+                      Dim keycode As Byte = XKeysymToKeycode(d, keysym)
+                      XTestFakeKeyEvent(d, keycode, 1, 0)
+                      XTestFakeKeyEvent(d, keycode, 0, 0)
+                  End Sub)
+    End Sub
+
+    ''' <summary>Sends input on a display connection of its own, then pumps messages.</summary>
+    Private Sub RealInput(ByVal send As Action(Of IntPtr))
         Dim d As IntPtr = XOpenDisplay(IntPtr.Zero)
-        If keysym = 0 Then
-            XTestFakeMotionEvent(d, -1, screenPoint.X, screenPoint.Y, 0)
-            XTestFakeButtonEvent(d, 1, 1, 0)
-            XTestFakeButtonEvent(d, 1, 0, 0)
-        Else
-            XTestFakeKeyEvent(d, XKeysymToKeycode(d, keysym), 1, 0)
-            XTestFakeKeyEvent(d, XKeysymToKeycode(d, keysym), 0, 0)
-        End If
+        send(d)
         XCloseDisplay(d)
         Pump(300)
     End Sub
