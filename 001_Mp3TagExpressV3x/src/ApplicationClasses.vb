@@ -120,6 +120,7 @@ Module AppFunctions
         ' The "don't ask again" choice is applied whichever button closed the dialog, including a
         ' cancelled exit.
         If dlgSave.chkDontAskAgain.Checked Then GlbAppVars.structPreferences.booConfirmAppExit = False
+        dlgSave.Dispose()
         Return ConfirmAppShutDown
     End Function
 
@@ -143,6 +144,7 @@ Module AppFunctions
         If booCalledFromHelpAbout Then frmEULAMessage.booShowCloseButton = True
 
         frmEULAMessage.ShowDialog()
+        frmEULAMessage.Dispose()
 
     End Sub
 
