@@ -42,6 +42,6 @@ Public Class clsFSSearch
             Next
         Next
         If booTopLevel Then System.Windows.Forms.Application.DoEvents()
-        Return colFiles
+        Return colRecursiveSearchResults
     End Function
 End Class
