@@ -58,6 +58,8 @@ Public NotInheritable Class ListViewEx
         MyBase.OnDragDrop(e)
         If Not allowRowReorder Then Return
         If Me.SelectedItems.Count = 0 Then Return
+        If Not e.Data.GetDataPresent(DataFormats.Text) Then Return
+        If CStr(e.Data.GetData(REORDER.GetType)) <> REORDER Then Return
 
         'Get the mouse coordinates and find the item under them
         Dim screenPoint As Point = New Point(e.X, e.Y)
@@ -105,7 +107,7 @@ Public NotInheritable Class ListViewEx
             Items.Remove(removeItem)
         Next
         'Set the focus on the record to add the row highlight
-        If Me.iCurrRow > 0 Then
+        If Me.iCurrRow >= 0 Then
             ' iCurrRow is the row under the cursor at the last drag-over. For a single moved row,
             ' that index now holds the moved row.
             Me.Items(iCurrRow).Focused = True
@@ -145,7 +147,7 @@ Public NotInheritable Class ListViewEx
         End If
         'If the item is an RelativePath Item the drag is not allowed
         'Dont let them drag the RelativePath or warning
-        If SelectedItems.Count = 1 And SelectedItems(0).SubItems(frmMainForm.colItemType.Index).Text = "RelativePath" Then
+        If SelectedItems.Count = 1 AndAlso SelectedItems(0).SubItems(frmMainForm.colItemType.Index).Text = "RelativePath" Then
             e.Effect = DragDropEffects.None
             Return
         End If
@@ -162,8 +164,10 @@ Public NotInheritable Class ListViewEx
 
         Me.iCurrRow = dragToItem.Index
         ' Focus moves to the row under the cursor so the user sees where the rows will land.
-        Dim tsi As ListViewItem = Me.Items(iPrevRow)
-        tsi.Focused = False
+        If iPrevRow < Me.Items.Count Then
+            Dim tsi As ListViewItem = Me.Items(iPrevRow)
+            tsi.Focused = False
+        End If
         dragToItem.Focused = True
         iPrevRow = dragToItem.Index
 
@@ -208,7 +212,6 @@ Public NotInheritable Class ListViewEx
             e.Effect = DragDropEffects.None
             Return
         End If
-        MyBase.OnDragEnter(e)
 
         Dim value As String = CStr(e.Data.GetData(REORDER.GetType))
 
