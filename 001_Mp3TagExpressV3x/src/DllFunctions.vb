@@ -23,7 +23,7 @@ Module DllFunctions
         strDllNameArguement = vbQuote & strDllName & vbQuote
 
         Try
-            Dim MyRegProc As New Process()
+            Using MyRegProc As New Process()
             MyRegProc.StartInfo.FileName = "regsvr32.exe"
             ' /s suppresses regsvr32's own message boxes, so the outcome is known only from the
             ' exit code.
@@ -36,14 +36,14 @@ Module DllFunctions
                 ' run while regsvr32 works.
                 System.Windows.Forms.Application.DoEvents()
             Loop
-            ' Only exit code -1 counts as failure; every other code, including other nonzero
-            ' values, returns True.
-            If MyRegProc.ExitCode = -1 Then
+            ' Any nonzero exit code counts as failure; only exit code 0 returns True.
+            If MyRegProc.ExitCode <> 0 Then
                 MsgBox("Error Registering: " & strDllName)
                 Return False
             Else
                 Return True
             End If
+            End Using
         Catch ex As Exception
             MsgBox("Error Registering DLL: " & ex.Message)
             Return False
@@ -53,9 +53,9 @@ Module DllFunctions
     Public Function UnRegisterDLL(ByVal strDllName As String) As Boolean
         Dim strDllNameArguement As String = vbQuote & strDllName & vbQuote
         Try
-            Dim MyRegProc As New Process()
+            Using MyRegProc As New Process()
             MyRegProc.StartInfo.FileName = "regsvr32.exe"
-            ' /u unregisters; as with RegisterDLL, only -1 counts as failure.
+            ' /u unregisters; as with RegisterDLL, any nonzero exit code counts as failure.
             MyRegProc.StartInfo.Arguments = "/u /s " & strDllNameArguement
             MyRegProc.Start()
             ' Loop in order to let VB react. Otherwise, until the Shell
@@ -63,12 +63,13 @@ Module DllFunctions
             Do Until MyRegProc.HasExited
                 System.Windows.Forms.Application.DoEvents()
             Loop
-            If MyRegProc.ExitCode = -1 Then
+            If MyRegProc.ExitCode <> 0 Then
                 MsgBox("Error Registering: " & strDllName)
                 Return False
             Else
                 Return True
             End If
+            End Using
         Catch ex As Exception
             MsgBox("Error Registering DLL: " & ex.Message)
             Return False
