@@ -161,10 +161,10 @@ Public Class DownloadWorker
         If _destPath = "" Then
             Throw New System.InvalidOperationException("No Destination Path specified")
         End If
-        Dim web_stream As IO.Stream
+        Dim web_stream As IO.Stream = Nothing
         Dim request As System.Net.HttpWebRequest
-        Dim URLResponse As System.Net.HttpWebResponse
-        Dim fileStream As IO.FileStream
+        Dim URLResponse As System.Net.HttpWebResponse = Nothing
+        Dim fileStream As IO.FileStream = Nothing
         Dim bytes() As Byte
         Dim byteCount As Integer
 
@@ -222,9 +222,15 @@ Public Class DownloadWorker
                 ChangeStatus(DownLoadStatus.Completed)
             Else
                 Kill(_destPath)
+                If _status <> DownLoadStatus.ErrorOccured Then
+                    ChangeStatus(DownLoadStatus.Cancelled)
+                End If
             End If
 
         Catch ex As Exception
+            If fileStream IsNot Nothing Then fileStream.Close()
+            If web_stream IsNot Nothing Then web_stream.Close()
+            If URLResponse IsNot Nothing Then URLResponse.Close()
             _errorDescription = ex.Message
             ChangeStatus(DownLoadStatus.ErrorOccured)
         End Try
