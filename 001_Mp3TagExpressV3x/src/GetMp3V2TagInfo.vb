@@ -51,6 +51,7 @@ Module GetMp3V2TagInfo
         ReDim Preserve arrTagValues(0)
         ReDim Preserve arrTagNames(0)
         fsStream = New FileStream(Mp3File, FileMode.Open, FileAccess.Read)
+        Try
         BinaryReader = New BinaryReader(fsStream)
         ID3V2TagHeader = BytesToString(BinaryReader.ReadBytes(10))
 
@@ -67,7 +68,7 @@ Module GetMp3V2TagInfo
             'The tag cannot be larger than the data remaining in the file
             If id3V2Size < 0 Then id3V2Size = 0
             If id3V2Size > fsStream.Length - fsStream.Position Then id3V2Size = Math.Max(0, fsStream.Length - fsStream.Position)
-            ID3Data = BytesToString(BinaryReader.ReadBytes(id3V2Size))
+            ID3Data = System.Text.Encoding.GetEncoding(28591).GetString(BinaryReader.ReadBytes(id3V2Size))
             BinaryReader.Close()
             fsStream.Close()
             'Do Loop while there is more ID3V2Frame data avail.
@@ -91,6 +92,7 @@ Module GetMp3V2TagInfo
                     If FrameLength > id3V2Size Then Exit While
                     'to save time if Framelength is zero you are past all data.
                     If FrameLength > 0 Then
+                        strTagInfo = ""
                         Select Case Left(FrameID, 1)
                             Case "T"
                                 ' StreamLength + 11 skips the 10-byte frame header and the
@@ -144,6 +146,9 @@ Module GetMp3V2TagInfo
             arrTagNames(0) = "ID3"
             arrTagValues(0) = "xx.xx"
         End If
+        Finally
+            fsStream.Close()
+        End Try
 
         ' A version 2 tag that yields no stored frames leaves element 0 as the caller passed it.
         If STR_TEMP > 0 Then
@@ -192,7 +197,7 @@ Module GetMp3V2TagInfo
         Else
             NonSynchSafeToLong = 0
             For i = 1 To 4
-                N = Asc(Mid(SizeBytes, i, 1))
+                N = AscW(Mid(SizeBytes, i, 1))
                 ' This is plain big-endian: 00 00 01 00 gives 256.
                 NonSynchSafeToLong = NonSynchSafeToLong + N * 2 ^ ((4 - i) * 8)
             Next
