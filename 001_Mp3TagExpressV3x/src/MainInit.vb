@@ -29,6 +29,8 @@ Module MainInit
         ' stay ahead of every form or control.
         If Thread.CurrentThread.GetApartmentState() <> ApartmentState.STA Then Thread.CurrentThread.SetApartmentState(ApartmentState.STA)
 
+        GlbVars.GlbAppName = "MP3 Tag Express"
+
         'Environment Checks
         GetEnvironment()
 
@@ -67,7 +69,7 @@ Module MainInit
         End If
 
         'Get the Application Execution Path
-        GlbVars.GlbAppExecutionPath = Microsoft.VisualBasic.Left(AppDomain.CurrentDomain.BaseDirectory, AppDomain.CurrentDomain.BaseDirectory.Length - 1)
+        GlbVars.GlbAppExecutionPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("\"c, "/"c)
         'Check for the Development Path
         If Microsoft.VisualBasic.Right(GlbVars.GlbAppExecutionPath, 8) = "\Src\bin" Then
             'Use The Development Path
@@ -124,16 +126,15 @@ Module MainInit
     End Sub
 
     ''' <summary>
-    ''' Product.xml is read from the current directory, not from GlbAppExecutionPath. Starting with
-    ''' another working directory makes the load fail, and the error reaches the message box in
-    ''' Main.
+    ''' Product.xml is read from GlbAppExecutionPath, not from the current directory. A load failure
+    ''' reaches the message box in Main.
     ''' </summary>
     Public Sub LoadProductInfo()
         Dim tblDS As DataSet
         Dim tblRow As DataRow
 
         'Import the Product Info Table into a DataSet
-        tblDS = GlobalFunctions.LoadDataSetFromXML(CurDir() & "\Product.xml")
+        tblDS = GlobalFunctions.LoadDataSetFromXML(GlbVars.GlbAppExecutionPath & "\Product.xml")
 
         ' Only the first row of the first table is used. A file with no table or no rows throws
         ' here.

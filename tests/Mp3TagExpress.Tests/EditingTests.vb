@@ -202,8 +202,6 @@ Public Class EditingTests
                      File.WriteAllText(table, "# test table" & vbLf)
                      Environment.SetEnvironmentVariable("GENPUID_TABLE", table)
                      Environment.SetEnvironmentVariable("STUB_HOST_LOG", log)
-                     ' the test host's base directory has no trailing "/", so MainInit cut a character off it
-                     GlbVars.GlbAppExecutionPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
                      Try
                          Dim lv = Load(f, folder, {"a.mp3", "Tagged", "Wrong", "Wrong"}, {"b.mp3", "Other", "Other", "Other", "0", "0.5"})
                          SelectRows(lv, "a.mp3")
@@ -231,7 +229,6 @@ Public Class EditingTests
     Public Sub AutoLookupStopsOnEsc()
         WithMain(Sub(f, folder)
                      Environment.SetEnvironmentVariable("STUB_HOST_LOG", Path.Combine(folder, "host.log"))
-                     GlbVars.GlbAppExecutionPath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c)
                      Try
                          Dim lv = Load(f, folder, {"a.mp3", "A", "A", "A"}, {"b.mp3", "B", "B", "B"}, {"c.mp3", "C", "C", "C"})
                          Using answers As New DialogAnswerer(), esc As New Timer With {.Interval = 20}
