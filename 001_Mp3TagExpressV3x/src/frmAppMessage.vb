@@ -112,12 +112,12 @@ Public Class frmAppMessage
     Private Sub btnAppMessagePrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnAppMessagePrint.Click
         Try
             With Me.PrintDialogAppMessage
+                ' A fresh settings object each time, so the dialog opens on the default printer.
+                Me.PrintDocumentAppMessage.PrinterSettings = New System.Drawing.Printing.PrinterSettings
                 .Document = Me.PrintDocumentAppMessage
                 .AllowPrintToFile = True
                 .AllowSelection = False
                 .AllowSomePages = False
-                ' A fresh settings object each time, so the dialog opens on the default printer.
-                .PrinterSettings = New System.Drawing.Printing.PrinterSettings
                 If .ShowDialog() = System.Windows.Forms.DialogResult.Cancel Then Exit Sub
             End With
             ' The page setup dialog is never shown; this only forces portrait.
@@ -148,6 +148,8 @@ Public Class frmAppMessage
 
         rect = New RectangleF(e.PageBounds.Left + 20, e.PageBounds.Top + 20, e.PageBounds.Right - 60, e.PageBounds.Bottom - 20)
         e.Graphics.DrawString(rtbAppMessage.Text, fontRegular, Brushes.Black, rect)
+        font1.Dispose()
+        fontRegular.Dispose()
     End Sub
 #End Region
 
