@@ -208,10 +208,11 @@ Public Class frmCompressCfg
     End Sub
 
     ''' <summary>
-    ''' Ok closes without calling UpdateProperties, so edits made after the last Apply never reach
-    ''' the properties.
+    ''' Ok calls UpdateProperties before closing, so edits made after the last Apply reach the
+    ''' properties.
     ''' </summary>
     Private Sub btnOk_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOk.Click
+        UpdateProperties()
         Close()
     End Sub
 
