@@ -29,6 +29,7 @@ Public Class frmLFA
         startInfo.UseShellExecute = True
 
         p = System.Diagnostics.Process.Start(startInfo)
+        If p IsNot Nothing Then p.Dispose()
     End Sub
 
     Private Sub btnRegister_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnQuit.Click
