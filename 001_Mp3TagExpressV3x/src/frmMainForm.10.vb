@@ -167,7 +167,7 @@ Partial Public Class frmMainForm
 			End If
 		End If
 		'---------------------------------------------------------------------------
-		booFileListDirtyFlag = False
+		If ListViewPlayList.SelectedItems.Count = ListViewPlayList.Items.Count AndAlso FileLen(GlbVars.GlbApplicationDataLogs & "\SaveTagErrors.txt") = 0 Then booFileListDirtyFlag = False
 		ListViewPlayList.Focus()
 	End Sub
 
@@ -232,9 +232,10 @@ Partial Public Class frmMainForm
 		' temporarily turn listview updating off
 		ListViewPlayList.BeginUpdate()
 		Dim intIndxItems As Integer
-		' VB reads the upper bound once, when the loop starts. The list must not shrink while
-		' DoEvents runs inside the loop.
+		' VB reads the upper bound once, when the loop starts. The loop stops early if the list
+		' shrinks while DoEvents runs inside the loop.
 		For intIndxItems = 0 To ListViewPlayList.Items.Count - 1
+			If intIndxItems >= ListViewPlayList.Items.Count Then Exit For
 			Dim strFullFileName As String = ""
 			Dim strErrMsg As String = ""
 			If ListViewPlayList.Items(intIndxItems).SubItems(GetListViewColIdx(ListViewPlayList, "colItemType")).Text = "File" Then
@@ -288,7 +289,7 @@ Partial Public Class frmMainForm
 			End If
 		End If
 		'---------------------------------------------------------------------------
-		booFileListDirtyFlag = False
+		If FileLen(GlbVars.GlbApplicationDataLogs & "\SaveTagErrors.txt") = 0 Then booFileListDirtyFlag = False
 		ListViewPlayList.Focus()
 	End Sub
 
