@@ -319,6 +319,7 @@ Partial Public Class frmMainForm
 					strTargetPath = strCurrPath & "\" & strCurrAlbumTag
 					strItemRelPathGroup = objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colRelPathGroup")).Text
 
+					Try
 					Dim objDirInfoTarget As New DirectoryInfo(strTargetPath)
 					' Created only when missing, so several files with the same album share one
 					' folder.
@@ -364,6 +365,9 @@ Partial Public Class frmMainForm
 					 strItemRelPathGroup & "\" & strCurrAlbumTag
 
 					objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colStatus")).Text = "Moved"
+					Catch ex As Exception
+						MsgBox("Error Moving: " & strCurrFileName & vbNewLine & ex.Message)
+					End Try
 
 				Else
 					objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colStatus")).Text = "No Album Tag"
@@ -449,7 +453,7 @@ Partial Public Class frmMainForm
 
 		Next
 
-		If booFileListDirtyFlag Then
+		If intCount > 0 Then
 			' The count lets every item recorded in this run be undone as a single step.
 			PushUndoElementsQty(intCount)  'added to support Undo
 		End If
