@@ -50,7 +50,7 @@ Partial Public Class frmMainForm
                 If strTmpActualGroup <> lstItem.SubItems(GetListViewColIdx(Me.ListViewPlayList, "colRelPathGroup")).Text Then
 
                     strTmpActualGroup = lstItem.SubItems(GetListViewColIdx(Me.ListViewPlayList, "colRelPathGroup")).Text
-                    intGroupFileListIdx = lstItem.Index - 1
+                    intGroupFileListIdx = lstItem.Index
 
                     i = 0
                     ' Counts consecutive rows sharing this group. The width is set from the last
