@@ -129,12 +129,12 @@ Partial Public Class frmMainForm
                         lvi.SubItems.Item(GetListViewColIdx _
                            (ListViewPlayList, "colStatus")).Text = "Moved"
 
+                        lngFileCount = lngFileCount + 1
+
                     Catch ex As Exception
                         MsgBox("Error Moving: " & strFileName & vbCrLf & _
                                      ex.Message, MsgBoxStyle.OkOnly)
                     End Try
-
-                    lngFileCount = lngFileCount + 1
 
                     ProgressBarMainForm.Value = lngFileCount
 
@@ -287,6 +287,7 @@ Partial Public Class frmMainForm
                         MsgBox("Error Moving: " & strFolderName & vbCrLf & _
                             "to: " & strMoveFolder & vbCrLf & "Error: " & _
                              ex.Message, MsgBoxStyle.OkOnly)
+                        Continue For
                     End Try
 
                     colFilesUnderFolder = New Collection
@@ -437,7 +438,12 @@ Partial Public Class frmMainForm
                     opendirectoryinfo.MoveTo(strDestFolderAndPath & "\" & strSourceFolderName)
 
                 Catch ex As Exception
-
+                    MsgBox("Error Quarantining: " & strSourceFolderName & vbCrLf & _
+                                 ex.Message, MsgBoxStyle.OkOnly)
+                    Me.Cursor = Cursors.Arrow
+                    statMainForm.Text = "Folder not quarantined: " & _
+                               strSourceFileAndPath & "\" & strSourceFolderName
+                    Exit Sub
                 End Try
 
                 lngFileCount = 0
@@ -464,7 +470,7 @@ Partial Public Class frmMainForm
 
                 If (lngIndex > 0) Then
                     ListViewPlayList.Items(lngIndex - 1).Selected = True
-                Else
+                ElseIf ListViewPlayList.Items.Count > 0 Then
                     ListViewPlayList.Items(0).Selected = True
                 End If
 
@@ -518,6 +524,8 @@ Partial Public Class frmMainForm
                     ' The row is removed only after its file moved.
                     lvi.Remove()
 
+                    lngFileCount = lngFileCount + 1
+
 
                     ' Deletes the source folder once it has no files left. GetFiles counts
                     ' files only. DirectoryInfo.Delete without arguments throws when
@@ -533,8 +541,6 @@ Partial Public Class frmMainForm
                     MsgBox("Error Quarantining: " & strFileName & vbCrLf & _
                                  ex.Message, MsgBoxStyle.OkOnly)
                 End Try
-
-                lngFileCount = lngFileCount + 1
 
                 ProgressBarMainForm.Value = lngFileCount
 
