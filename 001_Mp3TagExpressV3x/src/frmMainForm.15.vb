@@ -113,9 +113,9 @@ Partial Public Class frmMainForm
 
                 Next lstItem
 
-                ' The count lets undo treat this whole batch as one step. No count is pushed while
-                ' the flag is still False.
-                If booFileListDirtyFlag = True Then
+                ' The count lets undo treat this whole batch as one step. No count is pushed when
+                ' no row was recorded.
+                If intUndoCount > 0 Then
                     Call PushUndoElementsQty(intUndoCount)
                 End If
 
@@ -207,7 +207,7 @@ Partial Public Class frmMainForm
 
         Next lstItem
 
-        If booFileListDirtyFlag = True Then
+        If intUndoCount > 0 Then
             Call PushUndoElementsQty(intUndoCount)
         End If
 
@@ -262,7 +262,7 @@ Partial Public Class frmMainForm
                 End Try
 
                 ' Only one row changes here, so the undo count is at most 1.
-                If booFileListDirtyFlag = True Then
+                If intUndoCount > 0 Then
                     Call PushUndoElementsQty(intUndoCount)
                 End If
             End If
