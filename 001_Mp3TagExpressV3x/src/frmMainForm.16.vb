@@ -32,6 +32,7 @@ Partial Public Class frmMainForm
         frmTrimmingOptionsLocal.ShowDialog()
         ' A cancelled dialog leaves every row untouched.
         If frmTrimmingOptionsLocal.booProceedWithReplace = False Then
+            frmTrimmingOptionsLocal.Dispose()
             Exit Sub
         End If
         strArtist = ""
@@ -46,6 +47,7 @@ Partial Public Class frmMainForm
         strFileNamePartNoExt = ""
         intReplaceQty = 10
         If ListViewPlayList.SelectedItems.Count = 0 Then
+            frmTrimmingOptionsLocal.Dispose()
             Exit Sub
         End If
         statMainForm.Text = "Please wait..."
@@ -142,5 +144,6 @@ Partial Public Class frmMainForm
         statMainForm.Text = ""
         Me.Cursor = Cursors.Arrow
         Application.DoEvents()
+        frmTrimmingOptionsLocal.Dispose()
     End Sub
 End Class
