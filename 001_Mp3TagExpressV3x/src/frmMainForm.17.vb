@@ -103,6 +103,7 @@ Partial Public Class frmMainForm
                                     End If
                                     If Len(strNewTitle) < Len(strTagTitle) Then booUpdateTag = True
                                 End If
+                                If Not booUpdateTag Then strNewTitle = strTagTitle
                                 If booTrimExtra And booUpdateTag Then
                                     strNewTitle = TrimExtra(strNewTitle, False)
                                 End If
@@ -189,7 +190,7 @@ Partial Public Class frmMainForm
                         ' Keeps the window responsive while a large selection is processed.
                         System.Windows.Forms.Application.DoEvents()
                     Next
-                    If booFileListDirtyFlag Then
+                    If intFilesQty > 0 Then
                         ' The undo group size is the number of File rows snapshotted, so one undo
                         ' step restores the whole batch.
                         PushUndoElementsQty(intFilesQty)
