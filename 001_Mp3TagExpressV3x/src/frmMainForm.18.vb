@@ -131,7 +131,7 @@ leave0:
 
         ' This method only sets the flag and never clears it, so it may already be True from
         ' earlier edits.
-        If booFileListDirtyFlag Then
+        If booFileListDirtyFlag OrElse t > 0 Then
             PushUndoElementsQty(t)
         End If
         statMainForm.Text = ""
