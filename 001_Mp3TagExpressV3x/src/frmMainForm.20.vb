@@ -94,6 +94,7 @@ Partial Public Class frmMainForm
         Dim lngFileCount As Integer
 
         Dim F As Integer
+        Dim bListUpdating As Boolean = False
 
 
         ' The user's current column order is saved here and put back after loading. In between,
@@ -183,6 +184,7 @@ Partial Public Class frmMainForm
         End If
 
 
+        Try
         ' The column-index block is optional. When present, the loop ends only on a <ColIdx18>
         ' line, so that element must exist and come last in the block.
         strLine = Trim(LineInput(F))
@@ -294,12 +296,12 @@ Partial Public Class frmMainForm
             colFileSize.DisplayIndex = 17
             colID3TagVer.DisplayIndex = 18
 
+            ' One line after the column block is skipped, and the next line must start with
+            ' <FileListInfo>. This relies on that fixed line layout.
+            strLine = Trim(LineInput(F))
+            strLine = Trim(LineInput(F))
         End If
 
-        ' One line after the column block is skipped, and the next line must start with
-        ' <FileListInfo>. This relies on that fixed line layout.
-        strLine = Trim(LineInput(F))
-        strLine = Trim(LineInput(F))
         If Microsoft.VisualBasic.Left(strLine, 14) = "<FileListInfo>" Then
             bContinue = True
             While bContinue = True
@@ -327,6 +329,7 @@ Partial Public Class frmMainForm
         Me.Cursor = Cursors.WaitCursor
         ' Stops the list from redrawing for each added row until EndUpdate.
         ListViewPlayList.BeginUpdate()
+        bListUpdating = True
 
 
         ' Only lines starting with <FileList> begin an entry, and all other lines are skipped.
@@ -571,7 +574,7 @@ Partial Public Class frmMainForm
 
         End While
 
-
+        Finally
         ' Closes the file before the saved column order is restored.
         FileClose(F)
 
@@ -597,13 +600,14 @@ Partial Public Class frmMainForm
         colID3TagVer.DisplayIndex = lngCurDispIndex_ID3TagVer
 
         ' Pairs with BeginUpdate above and redraws the list once with all rows.
-        ListViewPlayList.EndUpdate()
+        If bListUpdating Then ListViewPlayList.EndUpdate()
         ProgressBarMainForm.Value = 0
         ProgressBarMainForm.Visible = False
+        Me.Cursor = Cursors.Arrow
+        End Try
         ' Str puts a leading space before a non-negative number, so 12 becomes " 12 Items were
         ' loaded."
         Me.statMainForm.Text = Str(lngFileCount) & " Items were loaded."
-        Me.Cursor = Cursors.Arrow
 
 
         Return True
