@@ -316,6 +316,7 @@ End Sub
         Dim litem As Object
         Dim intItemsChangedCount As Integer = 0
         Dim strClipBoardData As String = CType(Clipboard.GetData("Text"), String)
+        If strClipBoardData Is Nothing Then Return 0
         ' The clipboard text is split on "|". One piece is pasted into every selected file.
         ' Several pieces are handed out one per file in selection order, so "A|B|C" over three
         ' selected files gives A, B and C.
@@ -329,7 +330,7 @@ End Sub
 
         intItemIterator = 0
         For Each litem In ListViewPlayList.SelectedItems
-            If litem.SubItems(GetListViewColIdx(ListViewPlayList, "colItemType")).Text = "File" Then
+            If litem.SubItems(GetListViewColIdx(ListViewPlayList, "colItemType")).Text = "File" AndAlso (strClipBoardArray.Length = 1 OrElse istrClipBoardArrayPtr < strClipBoardArray.Length) Then
 
                 intItemIterator += 1
                 AddUndoItem(litem)
@@ -441,6 +442,7 @@ End Sub
         Application.DoEvents()
 
         For iListViewPtr = 0 To ListViewPlayList.Items.Count - 1
+            If iListViewPtr >= ListViewPlayList.Items.Count Then Exit For
             If ListViewPlayList.Items(iListViewPtr).SubItems(colItemType.Index).Text = "File" Then
                 ' One full path per line, and only for rows of type "File".
                 Print(intNextFreeFilePtr, ListViewPlayList.Items(iListViewPtr).SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text & vbNewLine)
@@ -458,11 +460,13 @@ End Sub
             ' Opens the playlist with whatever program Windows associates with .m3u files.
             Process.Start(System.Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\Mp3TagExpress.m3u")
         Catch exPRog As Exception
-            ' Only the no-association case is reported. Any other launch failure is caught and
-            ' ignored.
+            ' The no-association case gets its own message. Any other launch failure shows the
+            ' exception text.
             If exPRog.Message = "No application is associated with the specified file for this operation" Then
                 MsgBox("The file type is either invalid or Windows doesn't recognize it.")
                 Exit Sub
+            Else
+                MsgBox(exPRog.Message)
             End If
         End Try
     End Sub

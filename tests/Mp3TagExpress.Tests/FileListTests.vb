@@ -346,7 +346,12 @@ Public Class FileListTests
     <Fact>
     Public Sub LaunchListWritesThePlaylist()
         WithMusicListed(Sub(f, music)
-                            Click(f, "btnDefaultPlayer_Click")
+                            ' a failed launch (on Mono, always) now says why in a message box
+                            Using answers As New DialogAnswerer()
+                                answers.Press("", "OK")
+                                Click(f, "btnDefaultPlayer_Click")
+                                Pump(300)
+                            End Using
                             Dim m3u As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "/Mp3TagExpress.m3u"
                             Assert.Equal({"1.mp3", "2.mp3", "3.mp3"}, IO.File.ReadAllLines(m3u).Where(Function(l) l <> "").Select(Function(l) Path.GetFileName(l)))
                         End Sub)
