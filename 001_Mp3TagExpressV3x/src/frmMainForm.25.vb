@@ -247,7 +247,8 @@ EndMusicIPLookup:
                 Threading.Thread.Sleep(1000)
             End While
         Catch ex As Exception
-            ' Ignore errors
+            ' Pass the error on so the caller can report it
+            Throw
         Finally
             ' The field refers to the running tool only while this method runs and is Nothing
             ' afterwards.
