@@ -245,8 +245,7 @@ Partial Public Class frmMainForm
             Next
 
             ' booFileListDirtyFlag is a form-wide field and may already be True from earlier
-            ' edits. In that case the count is pushed even when no File row was selected, which
-            ' makes the count 0.
+            ' edits; a count of 0 (no File row selected) is then passed on and pushes no step.
             If booFileListDirtyFlag = True Then
                 PushUndoElementsQty(intBufItemsQty)
             End If

@@ -72,6 +72,8 @@ Partial Public Class frmMainForm
 
                 Catch ex As Exception
                     MsgBox("Error Renaming: " & strFullFileName & vbCrLf & ex.Message)
+                    CType(lvi.Tag, ListViewItem).SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text = strFullFileName
+                    CType(lvi.Tag, ListViewItem).SubItems(GetListViewColIdx(ListViewPlayList, "colFileName")).Text = System.IO.Path.GetFileName(strFullFileName)
                 End Try
             End If
 
@@ -96,6 +98,8 @@ Partial Public Class frmMainForm
     End Sub
 
     Private Sub PushUndoElementsQty(ByVal iPushQty As Integer)
+        ' A run that recorded no snapshot is no undo step.
+        If iPushQty = 0 Then Exit Sub
 
         ' maximum undo levels exceeded check
 
