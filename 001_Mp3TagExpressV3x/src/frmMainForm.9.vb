@@ -253,7 +253,7 @@ Partial Public Class frmMainForm
                 End If
 
                 ' Does my Playlist have records to play
-                If ListViewPlayList.FocusedItem.SubItems(GetListViewColIdx(ListViewPlayList, "colItemType")).Text = "File" Then
+                If ListViewPlayList.FocusedItem IsNot Nothing AndAlso ListViewPlayList.FocusedItem.SubItems(GetListViewColIdx(ListViewPlayList, "colItemType")).Text = "File" Then
                     ' Only "File" rows play, and folder header rows are ignored. Playback starts
                     ' at position 0.
                     If PlayAudioFile(ListViewPlayList.FocusedItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text, 0) = True Then
@@ -321,7 +321,7 @@ Partial Public Class frmMainForm
     '*------------------------------------------------------------------------'
     Private Sub MouseEnterEvent(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim activebutton As Control = CType(sender, Control)
-        Me.ForeColor = Color.Black
+        activebutton.ForeColor = Color.Black
         activebutton.BackColor = GlbAppVars.clrBtnHoverColor
         activebutton = Nothing
     End Sub
