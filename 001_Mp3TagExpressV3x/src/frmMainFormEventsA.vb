@@ -157,7 +157,7 @@ Partial Public Class frmMainForm
         End If
 
         'If the track position is beyond the track length, the go to end
-        If iCurrTrackPosition >= iCurrTrackLength Then
+        If iCurrTrackPosition >= iCurrTrackLength And Not (iCurrTrackPosition >= iPlayFileLoopEnd And chkLoopAudio.Checked = True) Then
             ' Freeing the stream here makes the next tick read it as STOPPED, and the stopped
             ' branch above then resets the VU meters, slider and button.
             Try
