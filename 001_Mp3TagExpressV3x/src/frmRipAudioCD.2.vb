@@ -356,7 +356,7 @@ Partial Public Class frmRipAudioCD
 
     Private Sub MouseEnterEvent(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim a As Control = CType(sender, Control)
-        Me.ForeColor = Color.Black
+        a.ForeColor = Color.Black
         a.BackColor = GlbAppVars.clrBtnHoverColor
         a = Nothing
     End Sub
