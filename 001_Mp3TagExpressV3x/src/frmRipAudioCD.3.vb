@@ -535,7 +535,7 @@ Partial Public Class frmRipAudioCD
                 If Len(Trim(strCDTrackTitle)) = 0 Then
 
                     'This disc has no titles for the tracks, so generate some to insert into the Mp3 tags
-                    strCDTrackTitle = String.Format("Track{0:00}.wav", intCDTrackId)
+                    strCDTrackTitle = String.Format("Track{0:00}", intCDTrackId)
 
                 Else
 
