@@ -311,6 +311,7 @@ Partial Public Class frmRipAudioCD
                 'Occasionally, we need to warn the user that they need to submit the CD. This occurs when the database entry is corrupt. 
                 If GlbAppVars.structPreferences.booAdviseFreeDbEntryMissing = True Then
                     AdviseFreeDbEntryMissing(False)
+                    booNoErrors = False
                 End If
             ElseIf response = "500" Then
                 tsLblStatus.Text = "Syntax error or command unimplemented."
@@ -476,7 +477,8 @@ Partial Public Class frmRipAudioCD
                         End If
 
                     Catch ex As Exception
-
+                        tsLblStatus.Text = "Unable to read disc in drive " & m_CurrentDrive & ": " & ex.Message
+                        UpdateEventLog(txtStatus, tsLblStatus.Text)
                     End Try
                 Else
                     tsLblStatus.Text = "Unable to access CD Drive: " & m_CurrentDrive
@@ -731,7 +733,8 @@ Partial Public Class frmRipAudioCD
             End If
 
         Catch ex As Exception
-
+            tsLblStatus.Text = "Unable to read disc in drive " & m_CurrentDrive & ": " & ex.Message
+            UpdateEventLog(txtStatus, tsLblStatus.Text)
         End Try
 
     End Sub
