@@ -30,8 +30,9 @@ Partial Public Class frmRipAudioCD
         Catch exOuter As Exception
             strFileDirectory = GlbAppExecutionPath
         End Try
+        Dim intFH As Integer
         Try
-            Dim intFH As Integer = FreeFile()
+            intFH = FreeFile()
             ' Output mode overwrites any earlier TrackList.txt in that folder.
             FileOpen(intFH, strFileDirectory & "\" & "TrackList.txt", OpenMode.Output, OpenAccess.Write)
             ' Pads the genre line to 60 columns to match the dashes. With year "1999" and genre
@@ -53,6 +54,7 @@ Partial Public Class frmRipAudioCD
             FileClose(intFH)
             Call LaunchWindowsNotePad(strFileDirectory & "\" & "TrackList.txt")
         Catch ex As Exception
+            If intFH > 0 Then FileClose(intFH)
             MsgBox("Error generating Track List," & vbCrLf & ex.Message)
         End Try
     End Sub
