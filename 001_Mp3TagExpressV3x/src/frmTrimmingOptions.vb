@@ -417,6 +417,7 @@ Public Class frmTrimmingOptions
                 arrReplaceQty(8) = txtReplaceDashQty.Text.Length
             Else
                 arrReplaceValues(8) = ""
+                arrReplaceQty(8) = txtReplaceDashQty.Text.Length
             End If
         Else
             arrReplaceTypesEnabled(8) = False
@@ -431,6 +432,7 @@ Public Class frmTrimmingOptions
                 arrReplaceQty(9) = txtReplaceUnderscoreQty.Text.Length
             Else
                 arrReplaceValues(9) = ""
+                arrReplaceQty(9) = txtReplaceUnderscoreQty.Text.Length
             End If
         Else
             arrReplaceTypesEnabled(9) = False
@@ -445,6 +447,7 @@ Public Class frmTrimmingOptions
                 arrReplaceQty(10) = txtReplaceSpaceQty.Text.Length
             Else
                 arrReplaceValues(10) = ""
+                arrReplaceQty(10) = txtReplaceSpaceQty.Text.Length
             End If
         Else
             arrReplaceTypesEnabled(10) = False
