@@ -13,7 +13,7 @@ Public Class frmAppMsgEULA
 
     Public booShowCloseButton As Boolean
     ''' <summary>
-    ''' A relative path, so it is resolved against the current working directory.
+    ''' A file name, read from the program's folder (GlbAppExecutionPath).
     ''' </summary>
     Private strEULAFileName As String = "Eula.rtf"
 
@@ -31,7 +31,7 @@ Public Class frmAppMsgEULA
 
         ' If the file is missing, the form closes before anything is recorded.
         Try
-            rtbEULA.LoadFile(strEULAFileName)
+            rtbEULA.LoadFile(GlbVars.GlbAppExecutionPath & "\" & strEULAFileName)
         Catch
             MsgBox("Missing RTF file: " & strEULAFileName)
             formEULA.Close()
