@@ -123,6 +123,13 @@ Public Class EditingTests
                      Assert.Equal({"Alpha", "Gamma"}, CStr(Clipboard.GetData("Text")).Split("|"c).OrderBy(Function(s) s).ToArray())
                      CallPrivate(f, "mnuPlayListCopyToTitle_Click", f, EventArgs.Empty)
                      Assert.Equal({"Alpha", "T2", "Gamma"}, {Cell(Row(lv, "Alpha.mp3"), "colTagTitle"), Cell(Row(lv, "Beta.mp3"), "colTagTitle"), Cell(Row(lv, "Gamma.mp3"), "colTagTitle")})
+                     ' an empty clipboard pastes nothing; two pieces over three rows leave the third as it was
+                     SelectRows(lv, "Alpha.mp3", "Beta.mp3", "Gamma.mp3")
+                     Clipboard.Clear()
+                     CallPrivate(f, "mnuContextPasteToTitleTag_Click", f, EventArgs.Empty)
+                     Clipboard.SetDataObject("A|B")
+                     CallPrivate(f, "mnuContextPasteToTitleTag_Click", f, EventArgs.Empty)
+                     Assert.Equal({"A", "B", "Gamma"}, {Cell(Row(lv, "Alpha.mp3"), "colTagTitle"), Cell(Row(lv, "Beta.mp3"), "colTagTitle"), Cell(Row(lv, "Gamma.mp3"), "colTagTitle")})
                  End Sub)
     End Sub
 
@@ -191,6 +198,13 @@ Public Class EditingTests
                      SelectRows(lv, "12-z.mp3")
                      CallPrivate(f, "mnuContextAppendTrackNumberToTrackTitle_Click", f, EventArgs.Empty)
                      Assert.Equal("12-Zed-03", Cell(Row(lv, "12-z.mp3"), "colTagTitle"))
+                     ' sorted by Type, a file is the first row and still gets its number
+                     CallPrivate(f, "ListViewPlayList_ColumnClick", lv, New ColumnClickEventArgs(GetListViewColIdx(lv, "colItemType")))
+                     Dim first As ListViewItem = lv.Items(0)
+                     SelectRows(lv, Cell(first, "colFileName"))
+                     Dim title As String = Cell(first, "colTagTitle")
+                     CallPrivate(f, "mnuContextAppendTrackNumberToTrackTitle_Click", f, EventArgs.Empty)
+                     Assert.Equal(title & "-0" & Trim(Cell(first, "colTagTrackNum")), Cell(first, "colTagTitle"))
                  End Sub)
     End Sub
 
@@ -300,6 +314,11 @@ Public Class EditingTests
                      Assert.Equal({"Music/bee.mp3", "Music/Cee/c.mp3", "Music/Title E.mp3", "Quarantine" & folder & "/Music/d.mp3", "Target/a.mp3", "Target/b.mp3", "Target/Eart/Ealb/e.mp3", "Target/Sub/s.mp3"},
                                   FilesUnder(folder).Where(Function(p) p.EndsWith(".mp3")).ToArray())
                      Assert.Equal(folder & "\Music\Title E.mp3", Cell(Row(lv, "Title E.mp3"), "colFullFileName"))
+                     ' quarantining the folder row of a list holding only that folder empties the list
+                     lv.Items.Clear()
+                     Load(f, folder, {"Q\q.mp3", "Art", "Alb", "Tq"}).Items(0).Selected = True
+                     CallPrivate(f, "mnuContextQuarantineFiles_Click", f, EventArgs.Empty)
+                     Assert.Equal(0, lv.Items.Count)
                  End Sub)
     End Sub
 
@@ -339,12 +358,13 @@ Public Class EditingTests
     Public Sub TrimmingRemovesCharactersArtistAlbumCustomTextAndTrackNumbers()
         WithMain(Sub(f, folder)
                      Dim lv = Load(f, folder, {"a.mp3", "Beatles", "Beatles Abbey Road", "Come%20Together feat. X"},
-                                   {"b.mp3", "Queen", "Queen Jazz", "03 - Mustapha"}, {"04 - tune.mp3", "A", "B", "C"})
-                     SelectRows(lv, "a.mp3", "b.mp3")
+                                   {"b.mp3", "Queen", "Queen Jazz", "03 - Mustapha"}, {"04 - tune.mp3", "A", "B", "A---B-C"})
+                     SelectRows(lv, "a.mp3", "b.mp3", "04 - tune.mp3")
                      Using answers As New DialogAnswerer()
-                         answers.Answer("Trim Character Options", Ticks({"chkReplacePercentTwenty", "chkReplaceInTitle"}))
-                         ' "Artist" ticked without its sub-option leaves each artist as it was
-                         answers.Answer("Trim Artist/Album", Ticks({"chkReplaceInArtist", "chkReplaceInAlbum", "chkTrimArtistFromAlbum"}))
+                         ' dashes only in runs of three ("---"), replaced with nothing
+                         answers.Answer("Trim Character Options", Ticks({"chkReplacePercentTwenty", "chkReplaceDashes", "chkReplaceInTitle"}, "txtReplaceDashQty", "---", "txtReplaceDashWith", "Nothing"))
+                         ' "Artist" and "Title" ticked without their sub-options leave each artist and title as it was
+                         answers.Answer("Trim Artist/Album", Ticks({"chkReplaceInArtist", "chkReplaceInAlbum", "chkTrimArtistFromAlbum", "chkReplaceInTitle"}))
                          answers.Answer("Custom Replace", Ticks({"chkReplaceInTitle"}, "txtValueToReplace", "feat.", "txtReplaceWith", "ft."))
                          CallPrivate(f, "mnuContextTrimSpecialCharacters_Click", f, EventArgs.Empty)
                          CallPrivate(f, "mnuContextTrimArtistAlbumFromTags_Click", f, EventArgs.Empty)
@@ -353,6 +373,7 @@ Public Class EditingTests
                      End Using
                      Assert.Equal({"Beatles", "Abbey Road", "Come Together ft. X"}, Tags(lv, "a.mp3", "colTagArtist", "colTagAlbum", "colTagTitle"))
                      Assert.Equal({"Queen", "Jazz"}, Tags(lv, "b.mp3", "colTagArtist", "colTagAlbum"))
+                     Assert.Equal("AB-C", Cell(Row(lv, "04 - tune.mp3"), "colTagTitle"))
                      SelectRows(lv, "b.mp3")
                      CallPrivate(f, "mnuContextTrimTrackNumFromTitleTag_Click", f, EventArgs.Empty)
                      Assert.Equal("Mustapha", Cell(Row(lv, "b.mp3"), "colTagTitle"))

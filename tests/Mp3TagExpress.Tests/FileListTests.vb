@@ -107,6 +107,14 @@ Public Class FileListTests
                                 Assert.Empty(answers.Seen.Where(Function(s) s.Contains("errors")))
                             End Using
                             Assert.Equal(Listed, Rows(f))
+                            ' a list without the column-index block loads the same rows
+                            IO.File.WriteAllLines(file, IO.File.ReadAllLines(file).Where(Function(l) Not l.Contains("ColIdx") AndAlso Not l.Contains("FileListColumnIndexes")))
+                            Click(f, "btnClearList_Click")
+                            Using answers As New DialogAnswerer()
+                                answers.Answer("Open", FileDialog(file, "Open"))
+                                Click(f, "mnuItmFileLoadList_Click")
+                            End Using
+                            Assert.Equal(Listed, Rows(f))
                         End Sub)
     End Sub
 
@@ -267,6 +275,23 @@ Public Class FileListTests
                             End Using
                             Assert.Equal(Listed.OrderBy(Function(r) r), Rows(f).OrderBy(Function(r) r))
                             Assert.Equal("8", Cell(f, Array.IndexOf(Rows(f), Listed(1)), "colTagTrackNum"))
+                            ' Undo of a rename whose file cannot go back (a new file has the old name) leaves the row on the name on disk
+                            Dim row As Integer = Array.IndexOf(Rows(f), Listed(1))
+                            List(f).SelectedItems.Cast(Of ListViewItem).ToList().ForEach(Sub(i) i.Selected = False)
+                            List(f).Items(row).Selected = True
+                            Using answers As New DialogAnswerer()
+                                answers.Answer("Rename File", Sub(d)
+                                                                  CType(GetField(d, "txtNewFilename"), TextBox).Text = "one.mp3"
+                                                                  FindButton(d, "Save").PerformClick()
+                                                              End Sub)
+                                answers.Press("Error Renaming", "OK")
+                                Click(f, "mnuContextRenameFile_Click")
+                                IO.File.WriteAllText(Path.Combine(music, "a", "1.mp3"), "new")
+                                Click(f, "mnuItmEditUndoEdit_Click")
+                                Assert.Equal(2, answers.Seen.Count)
+                            End Using
+                            Assert.True(IO.File.Exists(Path.Combine(music, "a", "one.mp3")))
+                            Assert.Equal({"one.mp3", "one.mp3"}, {Path.GetFileName(Cell(f, row, "colFullFileName").Replace("\", "/")), Cell(f, row, "colFileName")})
                         End Sub)
     End Sub
 

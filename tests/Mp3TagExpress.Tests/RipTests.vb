@@ -313,12 +313,37 @@ Public Class RipTests
     End Sub
 
     <Fact>
+    Public Sub RipOfATrackWithoutTitleNamesItByItsNumber()
+        MakeDisc(True, {"rock", "The Artist", "The Album"})
+        WithRipper(Sub(main, r)
+               GetCDInfo(r)
+               Dim music As String = Path.Combine(root, "Music")
+               SaveTo(r, music)
+               Chk(r, "chkKeepWaveFiles").Checked = True
+               Rows(r).Items(0).SubItems(1).Text = ""
+               Rows(r).Items(1).Checked = False
+               Rows(r).Items(2).Checked = False
+               Rip(r)
+               Assert.Equal({"Track01.mp3", "Track01.wav"}, Directory.GetFiles(music).Select(Function(p) Path.GetFileName(p)).OrderBy(Function(n) n).ToArray())
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub AdvancedSettingsAreUsedForTheNextRipAndKept()
         MakeDisc(True, {"rock", "The Artist", "The Album"})
         WithRipper(Sub(main, r)
                GetCDInfo(r)
                Dim music As String = Path.Combine(root, "Music")
                SaveTo(r, music)
+               ' Ok without Apply keeps the change too
+               Using answers As New DialogAnswerer()
+                   answers.Answer("Mp3 Compression Settings", Sub(d)
+                                                                  d.Controls.Find("comboBoxBitRate", True)(0).Text = "160"
+                                                                  FindButton(d, "Ok").PerformClick()
+                                                              End Sub)
+                   Click(r, "btnAdvancedMp3Settings_Click")
+               End Using
+               Assert.Equal("160", Ctl(Of ComboBox)(r, "cboEasyBitRate").Text)
                Using answers As New DialogAnswerer()
                    answers.Answer("Mp3 Compression Settings", Sub(d)
                                                                   d.Controls.Find("comboBoxBitRate", True)(0).Text = "192"

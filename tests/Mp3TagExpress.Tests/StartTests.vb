@@ -15,6 +15,23 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub StartedFromAnotherFolderFindsProductInfoAndLicence()
+        Ui.Run(Sub()
+                   Environment.CurrentDirectory = TestEnv.Fresh()
+                   Using answers As New DialogAnswerer()
+                       answers.Press("Error:", "OK").Press("Missing RTF", "OK")
+                       Dim f As frmMainForm = TestEnv.OpenMainForm(answers)
+                       Try
+                           Assert.Equal("MP3 Tag Express 3.4.0", f.Text)
+                           Assert.DoesNotContain(answers.Seen, Function(s) s.Contains("Error:") OrElse s.Contains("Missing RTF"))
+                       Finally
+                           TestEnv.CloseMainForm(f)
+                       End Try
+                   End Using
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub IniFileKeepsItsRules()
         Dim folder As String = TestEnv.Fresh()
         Dim ini As New IniFile(Path.Combine(folder, "Settings", "Test.ini"))
