@@ -4,7 +4,7 @@ Imports MP3Info.FileSearch
 Partial Public Class frmMainForm
     Inherits System.Windows.Forms.Form
 
-    Private g As Boolean
+    Private booStopAddingFolder As Boolean
 
     '*-----------------------------------------------------------------------------------------'
     Private Sub frmMainForm_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
@@ -361,10 +361,10 @@ Partial Public Class frmMainForm
     '*------------------------------------------------------------------------'
     Private Sub btnPlaylistAddFolder_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPlaylistAddFolder.Click
         ' While a folder is being added, this button reads "Stop!". The DoEvents calls in the add
-        ' loop let this click run, and setting g makes the loop quit before its next file.
+        ' loop let this click run, and setting booStopAddingFolder makes the loop quit before its next file.
         If btnPlaylistAddFolder.Text = "Stop!" Then
             btnPlaylistAddFolder.Text = "Add Folder"
-            g = True
+            booStopAddingFolder = True
             Exit Sub
         End If
 
@@ -435,9 +435,9 @@ Partial Public Class frmMainForm
             ' Iterate thru resultset and add the files to PlayList ListView 
             For i As Integer = 0 To fs.Files.Count - 1
                 ' Stop adding? 
-                If g = True Then
+                If booStopAddingFolder = True Then
                     ' Exit For leaves only the file loop, so after a stop the header cleanup,
-                    ' EndUpdate, log close and the reset of the button and g still run.
+                    ' EndUpdate, log close and the reset of the button and booStopAddingFolder still run.
                     Exit For
                 End If
 
@@ -522,8 +522,8 @@ Partial Public Class frmMainForm
             ProgressBarMainForm.Value = 0
             ProgressBarMainForm.Visible = False
             btnPlaylistAddFolder.Text = "Add Folder"
-            ' g must be cleared here, or the next folder add would stop at its first file.
-            g = False
+            ' booStopAddingFolder must be cleared here, or the next folder add would stop at its first file.
+            booStopAddingFolder = False
 
             If (iCount > 0) Then
                 statMainForm.Text = iCount & " files were added to the file list."
