@@ -428,8 +428,8 @@ Partial Public Class frmMainForm
             ' Show message on main form
             statMainForm.Text = "Adding " & BrowseFolder.SelectedPath & "..."
             ListViewPlayList.BeginUpdate()
-            Dim strPrevFileName As String = ""
-            Dim strFileName As String = ""
+            Dim strPrevFolder As String = ""
+            Dim strFolder As String = ""
             Dim strRelFolder As String = ""
             Dim strFullFileName As String = ""
             ' Iterate thru resultset and add the files to PlayList ListView 
@@ -443,15 +443,15 @@ Partial Public Class frmMainForm
 
                 ' Add all files to Playlist
                 strFullFileName = fs.Files(i)
-                strFileName = GetFilePath(strFullFileName)
+                strFolder = GetFilePath(strFullFileName)
 
-                ' Only build structure if new folder (strFileName
-                If strFileName <> strPrevFileName Then
+                ' Only build structure if new folder (strFolder
+                If strFolder <> strPrevFolder Then
                     ' Each file is compared only with the previous file's folder, so a new
                     ' RelativePath header row is added each time the folder changes. A folder
                     ' whose files reappear later in fs.Files gets a second header.
-                    strPrevFileName = strFileName
-                    statMainForm.Text = "Reading " & strFileName
+                    strPrevFolder = strFolder
+                    statMainForm.Text = "Reading " & strFolder
                     strRelFolder = GetFilePath(TruncatePathAtFolder(BrowseFolder.SelectedPath, strFullFileName))
                     AddFileToFileList(True, strRelFolder, strFullFileName, chkSkipTracksWithTags.Checked)
 
