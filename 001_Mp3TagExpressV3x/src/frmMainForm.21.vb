@@ -289,8 +289,8 @@ Partial Public Class frmMainForm
                 ' Mp3Class. The result is divided by 1000, and assigning a Double to an Integer
                 ' rounds, so 191800 becomes 192.
                 If Bitrate = 0 Or Bitrate < 128 Then
-                    Dim Bass As New Mp3Class(strFileName)
-                    Dim dblBitRateTmp As Double = Bass.GetBitrate()
+                    Dim objMp3Class As New Mp3Class(strFileName)
+                    Dim dblBitRateTmp As Double = objMp3Class.GetBitrate()
                     Dim intBitRateTmp As Integer
                     intBitRateTmp = dblBitRateTmp / 1000
                     strucMp3TagInfo.MpegFrameInfoBitrate = intBitRateTmp
