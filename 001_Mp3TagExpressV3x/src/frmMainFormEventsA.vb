@@ -44,8 +44,8 @@ Partial Public Class frmMainForm
             statMainForm.Text = "Error: " + GetBassErrorCode(Bass.BASS_ErrorGetCode())
             Return False
         End If
-        Dim pos As Long = Bass.BASS_ChannelGetLength(BassAudioStream)
-        iCurrTrackLength = Bass.BASS_ChannelBytes2Seconds(BassAudioStream, pos)
+        Dim lngStreamLength As Long = Bass.BASS_ChannelGetLength(BassAudioStream)
+        iCurrTrackLength = Bass.BASS_ChannelBytes2Seconds(BassAudioStream, lngStreamLength)
 
         ' The slider works in whole seconds of track length.
         tbPlayFileSlider.Maximum = iCurrTrackLength
