@@ -775,17 +775,17 @@ Partial Public Class frmMainForm
 
 #Region "Function FindListViewItems"
     Function FindListViewItems(ByVal lvListView As ListView, ByVal strSearchText As String, ByVal booExactMatch As Boolean, ByVal booSearchSubItems As Boolean, ByVal iStartingIndex As Integer) As ListViewItem
-        Dim objListViewIem As ListViewItem
+        Dim objListViewItem As ListViewItem
         Dim objListViewSubItem As ListViewItem.ListViewSubItem
         Dim blnItemFound As Boolean = False
         Dim iItemIdx As Integer = iStartingIndex
         Dim Index As Integer
         For Index = iItemIdx To lvListView.Items.Count - 1
-            objListViewIem = lvListView.Items.Item(Index)
+            objListViewItem = lvListView.Items.Item(Index)
             Dim sidx As Integer
             ' Subitems below index 4 are never searched.
-            For sidx = 4 To objListViewIem.SubItems.Count - 1
-                objListViewSubItem = objListViewIem.SubItems(sidx)
+            For sidx = 4 To objListViewItem.SubItems.Count - 1
+                objListViewSubItem = objListViewItem.SubItems(sidx)
                 Dim CtrX As Integer
                 Dim strTmp As String
                 ' The match is a case-insensitive substring test on trimmed text. With no match
@@ -793,7 +793,7 @@ Partial Public Class frmMainForm
                 strTmp = LCase(Trim(objListViewSubItem.Text))
                 For CtrX = 1 To Len(strTmp)
                     If Mid(strTmp, CtrX, Len(strSearchText)) = LCase(strSearchText) Then
-                        FindListViewItems = objListViewIem
+                        FindListViewItems = objListViewItem
                         blnItemFound = True
                         Exit For
                     End If
