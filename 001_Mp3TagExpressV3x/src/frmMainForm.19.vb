@@ -29,7 +29,7 @@ Partial Public Class frmMainForm
         Dim idxColumn3 As Integer = colStatus.DisplayIndex
         Dim idxColumn4 As Integer = colFileName.DisplayIndex
         Dim idxColumn5 As Integer = colTagArtist.DisplayIndex
-        Dim idxColumn06 As Integer = colTagAlbum.DisplayIndex
+        Dim idxColumn6 As Integer = colTagAlbum.DisplayIndex
         Dim idxColumn7 As Integer = colTagTrackNum.DisplayIndex
         Dim idxColumn8 As Integer = colTagTitle.DisplayIndex
         Dim idxColumn9 As Integer = colDuration.DisplayIndex
@@ -73,7 +73,7 @@ Partial Public Class frmMainForm
         Print(idxFileNumber, "    <ColIdx3>" & Trim(idxColumn3.ToString) & "</ColIdx3>" & vbCrLf)
         Print(idxFileNumber, "    <ColIdx4>" & Trim(idxColumn4.ToString) & "</ColIdx4>" & vbCrLf)
         Print(idxFileNumber, "    <ColIdx5>" & Trim(idxColumn5.ToString) & "</ColIdx5>" & vbCrLf)
-        Print(idxFileNumber, "    <ColIdx6>" & Trim(idxColumn06.ToString) & "</ColIdx6>" & vbCrLf)
+        Print(idxFileNumber, "    <ColIdx6>" & Trim(idxColumn6.ToString) & "</ColIdx6>" & vbCrLf)
         Print(idxFileNumber, "    <ColIdx7>" & Trim(idxColumn7.ToString) & "</ColIdx7>" & vbCrLf)
         Print(idxFileNumber, "    <ColIdx8>" & Trim(idxColumn8.ToString) & "</ColIdx8>" & vbCrLf)
         Print(idxFileNumber, "    <ColIdx9>" & Trim(idxColumn9.ToString) & "</ColIdx9>" & vbCrLf)
