@@ -105,102 +105,100 @@ Partial Public Class frmMainForm
         Me.Cursor = Cursors.WaitCursor
         'write all the items in the list to a XML file(strFileName)
         Dim idxItem As Integer
-        ' The numbers in these names do not follow the output order. Only the Print sequence
-        ' inside the loop decides the element order.
-        Dim strTempItemData1, strTempItemData2, strTempItemData3 As String
-        Dim strTempItemData4, strTempItemData5, strTempItemData6 As String
-        Dim strTempItemData7, strTempItemData8, strTempItemData9 As String
-        Dim strTempItemData10, strTempItemData11, strTempItemData12 As String
-        Dim strTempItemData13, strTempItemData14, strTempItemData15 As String
-        Dim strTempItemData16, strTempItemData17, strTempItemData18, strTempItemData19 As String
+        ' Only the Print sequence inside the loop decides the element order.
+        Dim strXmlBitRate, strXmlDuration, strXmlFileName As String
+        Dim strXmlMode, strXmlFileDate, strXmlFileSize As String
+        Dim strXmlFrequency, strXmlID3TagVer, strXmlTagYear As String
+        Dim strXmlFullFileName, strXmlTagGenre, strXmlItemType As String
+        Dim strXmlTagV2Genre, strXmlRelPathGroup, strXmlTagAlbum As String
+        Dim strXmlTagArtist, strXmlStatus, strXmlTagTrackNum, strXmlTagTitle As String
         ' The counter is 1-based because it also feeds the progress bar. The item is read at
         ' idxItem - 1. Each subitem index comes from GetListViewColIdx, looked up by column name,
         ' not from the DisplayIndex values captured above.
         For idxItem = 1 To Me.ListViewPlayList.Items.Count
             'Get Item data
-            strTempItemData14 = "    <RelPathGroup>" & _
+            strXmlRelPathGroup = "    <RelPathGroup>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colRelPathGroup")).Text & "</RelPathGroup>" & vbCrLf
             ' Cell text goes into the element as it stands.
-            strTempItemData12 = "    <ItemType>" & _
+            strXmlItemType = "    <ItemType>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colItemType")).Text & "</ItemType>" & vbCrLf
 
-            strTempItemData10 = "    <FullFileName>" & _
+            strXmlFullFileName = "    <FullFileName>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colFullFileName")).Text & "</FullFileName>" & vbCrLf
-            strTempItemData17 = "    <Status>" & _
+            strXmlStatus = "    <Status>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colStatus")).Text & "</Status>" & vbCrLf
-            strTempItemData3 = "    <FileName>" & _
+            strXmlFileName = "    <FileName>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colFileName")).Text & "</FileName>" & vbCrLf
-            strTempItemData16 = "    <TagArtist>" & _
+            strXmlTagArtist = "    <TagArtist>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colTagArtist")).Text & "</TagArtist>" & vbCrLf
-            strTempItemData15 = "    <TagAlbum>" & _
+            strXmlTagAlbum = "    <TagAlbum>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colTagAlbum")).Text & "</TagAlbum>" & vbCrLf
-            strTempItemData18 = "    <TagTrackNum>" & _
+            strXmlTagTrackNum = "    <TagTrackNum>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colTagTrackNum")).Text & "</TagTrackNum>" & vbCrLf
-            strTempItemData19 = "    <TagTitle>" & _
+            strXmlTagTitle = "    <TagTitle>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colTagTitle")).Text & "</TagTitle>" & vbCrLf
-            strTempItemData2 = "    <Duration>" & _
+            strXmlDuration = "    <Duration>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colDuration")).Text & "</Duration>" & vbCrLf
-            strTempItemData9 = "    <TagYear>" & _
+            strXmlTagYear = "    <TagYear>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colTagYear")).Text & "</TagYear>" & vbCrLf
-            strTempItemData11 = "    <TagGenre>" & _
+            strXmlTagGenre = "    <TagGenre>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colTagGenre")).Text & "</TagGenre>" & vbCrLf
-            strTempItemData13 = "    <TagV2Genre>" & _
+            strXmlTagV2Genre = "    <TagV2Genre>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colTagV2Genre")).Text & "</TagV2Genre>" & vbCrLf
-            strTempItemData1 = "    <BitRate>" & _
+            strXmlBitRate = "    <BitRate>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colBitRate")).Text & "</BitRate>" & vbCrLf
-            strTempItemData7 = "    <Frequency>" & _
+            strXmlFrequency = "    <Frequency>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colFrequency")).Text & "</Frequency>" & vbCrLf
-            strTempItemData4 = "    <Mode>" & _
+            strXmlMode = "    <Mode>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colMode")).Text & "</Mode>" & vbCrLf
-            strTempItemData5 = "    <FileDate>" & _
+            strXmlFileDate = "    <FileDate>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colFileDate")).Text & "</FileDate>" & vbCrLf
-            strTempItemData6 = "    <FileSize>" & _
+            strXmlFileSize = "    <FileSize>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colFileSize")).Text & "</FileSize>" & vbCrLf
-            strTempItemData8 = "    <ID3TagVer>" & _
+            strXmlID3TagVer = "    <ID3TagVer>" & _
                 Me.ListViewPlayList.Items.Item(idxItem - 1).SubItems(GetListViewColIdx _
                 (Me.ListViewPlayList, "colID3TagVer")).Text & "</ID3TagVer>" & vbCrLf
             'write the file info
             Print(idxFileNumber, "  <FileList>" & vbCrLf)
             ' This Print sequence fixes the order of the child elements inside each FileList. It
-            ' follows the column order used for the ColIdx elements above, not the variable
-            ' numbers.
-            Print(idxFileNumber, strTempItemData14)
-            Print(idxFileNumber, strTempItemData12)
-            Print(idxFileNumber, strTempItemData10)
-            Print(idxFileNumber, strTempItemData17)
-            Print(idxFileNumber, strTempItemData3)
-            Print(idxFileNumber, strTempItemData16)
-            Print(idxFileNumber, strTempItemData15)
-            Print(idxFileNumber, strTempItemData18)
-            Print(idxFileNumber, strTempItemData19)
-            Print(idxFileNumber, strTempItemData2)
-            Print(idxFileNumber, strTempItemData9)
-            Print(idxFileNumber, strTempItemData11)
-            Print(idxFileNumber, strTempItemData13)
-            Print(idxFileNumber, strTempItemData1)
-            Print(idxFileNumber, strTempItemData7)
-            Print(idxFileNumber, strTempItemData4)
-            Print(idxFileNumber, strTempItemData5)
-            Print(idxFileNumber, strTempItemData6)
-            Print(idxFileNumber, strTempItemData8)
+            ' follows the column order used for the ColIdx elements above.
+            Print(idxFileNumber, strXmlRelPathGroup)
+            Print(idxFileNumber, strXmlItemType)
+            Print(idxFileNumber, strXmlFullFileName)
+            Print(idxFileNumber, strXmlStatus)
+            Print(idxFileNumber, strXmlFileName)
+            Print(idxFileNumber, strXmlTagArtist)
+            Print(idxFileNumber, strXmlTagAlbum)
+            Print(idxFileNumber, strXmlTagTrackNum)
+            Print(idxFileNumber, strXmlTagTitle)
+            Print(idxFileNumber, strXmlDuration)
+            Print(idxFileNumber, strXmlTagYear)
+            Print(idxFileNumber, strXmlTagGenre)
+            Print(idxFileNumber, strXmlTagV2Genre)
+            Print(idxFileNumber, strXmlBitRate)
+            Print(idxFileNumber, strXmlFrequency)
+            Print(idxFileNumber, strXmlMode)
+            Print(idxFileNumber, strXmlFileDate)
+            Print(idxFileNumber, strXmlFileSize)
+            Print(idxFileNumber, strXmlID3TagVer)
             Print(idxFileNumber, "  </FileList>" & vbCrLf)
             'Update the statusbar ProgressBar
             Me.ProgressBarMainForm.Value = idxItem
