@@ -293,24 +293,24 @@ EndMusicIPLookup:
         End If
 
         'file get title
-        Dim flTit As DataTable
+        Dim tblTrack As DataTable
         ' Each table is read in its own Try. A missing table makes Tables(name) return Nothing and
         ' an empty table has no Rows(0), so only that field ends up empty.
         Try
-            flTit = objDataSet.Tables("track")
+            tblTrack = objDataSet.Tables("track")
 
             ' Only the first row is used, and columns are read by position as the DataSet inferred
             ' them from the XML.
-            stringTrackTitleID = flTit.Rows(0).Item(0)
-            strTrackArtistName = flTit.Rows(0).Item(2)
+            stringTrackTitleID = tblTrack.Rows(0).Item(0)
+            strTrackArtistName = tblTrack.Rows(0).Item(2)
 
             ' When column 2 equals the audio path it is blanked, and the title is taken from
             ' column 3 instead of column 4.
             If strTrackArtistName = strFileName Then
                 strTrackArtistName = ""
-                stringTrackTitle = flTit.Rows(0).Item(3)
+                stringTrackTitle = tblTrack.Rows(0).Item(3)
             Else
-                stringTrackTitle = flTit.Rows(0).Item(4)
+                stringTrackTitle = tblTrack.Rows(0).Item(4)
             End If
         Catch
             stringTrackTitleID = ""
@@ -322,22 +322,22 @@ EndMusicIPLookup:
 
         ' Get the Track Artist Info
         Try
-            Dim flAtst As DataTable
-            flAtst = objDataSet.Tables("artist")
+            Dim tblArtist As DataTable
+            tblArtist = objDataSet.Tables("artist")
 
-            stringTrackArtist = flAtst.Rows(0).Item(0)
+            stringTrackArtist = tblArtist.Rows(0).Item(0)
         Catch exTrackID3
             stringTrackArtist = ""
         End Try
 
         ' Get the Track Release Info - Album name and year
         Try
-            Dim flReleaseList As DataTable
-            flReleaseList = objDataSet.Tables("release")
+            Dim tblRelease As DataTable
+            tblRelease = objDataSet.Tables("release")
 
-            stringTrackReleaseID = flReleaseList.Rows(0).Item(0)
-            stringTrackAlbum = flReleaseList.Rows(0).Item(1)
-            stringTrackYear = flReleaseList.Rows(0).Item(2)
+            stringTrackReleaseID = tblRelease.Rows(0).Item(0)
+            stringTrackAlbum = tblRelease.Rows(0).Item(1)
+            stringTrackYear = tblRelease.Rows(0).Item(2)
         Catch exTrackID3
             stringTrackReleaseID = ""
             stringTrackAlbum = ""
@@ -345,7 +345,7 @@ EndMusicIPLookup:
         End Try
 
         ' Get the Track number - this may exist if the audio file was tagged by the EAC (Exact AudioCopy ripping tool)
-        Dim flTrackList As DataTable
+        Dim tblTrackList As DataTable
         Dim strTrackNumberCheck As String
 
         ' Read the track number from the track-list table
@@ -353,15 +353,15 @@ EndMusicIPLookup:
             ' An absent track-list table is checked for here, so a missing table gives an empty
             ' track number without relying on the exception.
             If objDataSet.Tables("track-list") IsNot Nothing Then
-                flTrackList = objDataSet.Tables("track-list")
-                strTrackNumberCheck = flTrackList.Rows(0).Item(0)
+                tblTrackList = objDataSet.Tables("track-list")
+                strTrackNumberCheck = tblTrackList.Rows(0).Item(0)
 
                 ' Make sure the track number field is not empty
                 If Len(strTrackNumberCheck) > 0 Then
                     ' The stored value is one less than the track number shown, so "4" becomes
                     ' "5". A value that is not numeric makes CInt throw, and the Catch leaves the
                     ' track number empty.
-                    stringTrackNumber = (CInt(flTrackList.Rows(0).Item(0)) + 1).ToString
+                    stringTrackNumber = (CInt(tblTrackList.Rows(0).Item(0)) + 1).ToString
                 Else
                     stringTrackNumber = ""
                 End If
@@ -372,11 +372,11 @@ EndMusicIPLookup:
             stringTrackNumber = ""
         End Try
 
-        Dim flGenList As DataTable
+        Dim tblGenre As DataTable
         ' Read the genre from the genre table
         Try
-            flGenList = objDataSet.Tables("genre")
-            stringTrackGenre = flGenList.Rows(0).Item(0)
+            tblGenre = objDataSet.Tables("genre")
+            stringTrackGenre = tblGenre.Rows(0).Item(0)
         Catch exTrackID3
             stringTrackGenre = ""
         End Try
