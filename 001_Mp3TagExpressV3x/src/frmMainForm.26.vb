@@ -323,7 +323,7 @@ Partial Public Class frmMainForm
             Dim lvi As Object
             Dim strCurrArtist As String
             Dim strOrigFQFileName As String
-            Dim strNewArtist As String
+            Dim strNewTagTitle As String
             Dim strNewTitle As String
             Dim strCurrTitle As String
             Dim strCurrDelimiter As String
@@ -345,7 +345,7 @@ Partial Public Class frmMainForm
                     strCurrTitle = Trim(lvi.SubItems(GetListViewColIdx(ListViewPlayList, "colTagTitle")).Text())
 
 
-                    strNewArtist = ""
+                    strNewTagTitle = ""
                     undoChanges = undoChanges + 1
                     ' The snapshot is taken before the title is changed, so undo restores the old
                     ' title.
@@ -362,7 +362,7 @@ Partial Public Class frmMainForm
                                 If Asc(Mid(strCurrTitle, i, 1)) = 32 Then
                                     strCurrDelimiter = " "
                                 End If
-                                strNewArtist = strNewArtist & Mid(strCurrTitle, i, 1)
+                                strNewTagTitle = strNewTagTitle & Mid(strCurrTitle, i, 1)
                             Else
 
                                 ' Separators between the track number and the title text are
@@ -373,7 +373,7 @@ Partial Public Class frmMainForm
 
                                 ' For example, title "03 Song" with artist "Band" becomes "03 -
                                 ' Band - Song", and "07-Song" becomes "07-Band - Song".
-                                strNewArtist = strNewArtist & "-" & strCurrDelimiter & strCurrArtist & " - " & Mid(strCurrTitle, i, Len(strCurrTitle) - i + 1)
+                                strNewTagTitle = strNewTagTitle & "-" & strCurrDelimiter & strCurrArtist & " - " & Mid(strCurrTitle, i, Len(strCurrTitle) - i + 1)
                                 Exit For
                             End If
                         Next
@@ -381,11 +381,11 @@ Partial Public Class frmMainForm
 
                     ' A title made only of digits and spaces leaves this non-empty, so that title
                     ' keeps its text apart from trimming.
-                    If Len(strNewArtist) = 0 Then
-                        strNewArtist = strCurrArtist & " - " & strCurrTitle
+                    If Len(strNewTagTitle) = 0 Then
+                        strNewTagTitle = strCurrArtist & " - " & strCurrTitle
                     End If
 
-                    lvi.SubItems(GetListViewColIdx(ListViewPlayList, "colTagTitle")).Text = Trim(strNewArtist)
+                    lvi.SubItems(GetListViewColIdx(ListViewPlayList, "colTagTitle")).Text = Trim(strNewTagTitle)
                     lvi.SubItems(GetListViewColIdx(ListViewPlayList, "colStatus")).Text = "Modified"
                     Me.booFileListDirtyFlag = True
                 End If
