@@ -36,13 +36,13 @@ Partial Public Class frmMainForm
         Me.Cursor = Cursors.WaitCursor
 
         Dim liSelectedListViewItem As Object
-        Dim strOldFileName, strFullFileName, strNewFileName, iStr, strTitle, strNewComment, strFilePath As String
+        Dim strOldFileName, strFullFileName, strNewFileName, strTrimmed, strTitle, strNewComment, strFilePath As String
         Dim i, z, t As Integer
 
         strOldFileName = ""
         strFullFileName = ""
         strNewFileName = ""
-        iStr = ""
+        strTrimmed = ""
         strTitle = ""
         strNewComment = ""
 
@@ -68,17 +68,17 @@ Partial Public Class frmMainForm
                     ' gives "- Song.mp3". The separator loop then gives "Song.mp3".
                     If (Asc(Mid(strOldFileName, i, 1)) > 47) And (Asc(Mid(strOldFileName, i, 1)) < 58) Then 'numeric
                     Else
-                        iStr = Trim(Microsoft.VisualBasic.Right(strOldFileName, Len(strOldFileName) - (i - 1)))
+                        strTrimmed = Trim(Microsoft.VisualBasic.Right(strOldFileName, Len(strOldFileName) - (i - 1)))
 
                         'trim away any leading separator chars
-                        For z = 1 To Len(iStr)
+                        For z = 1 To Len(strTrimmed)
 
-                            ' If iStr holds only separators, no char reaches the Else branch and
-                            ' iStr keeps them.
-                            If Mid(iStr, z, 1) = "-" Or Mid(iStr, z, 1) = "_" Or Mid(iStr, z, 1) = "." Or Mid(iStr, z, 1) = " " Then
+                            ' If strTrimmed holds only separators, no char reaches the Else branch and
+                            ' strTrimmed keeps them.
+                            If Mid(strTrimmed, z, 1) = "-" Or Mid(strTrimmed, z, 1) = "_" Or Mid(strTrimmed, z, 1) = "." Or Mid(strTrimmed, z, 1) = " " Then
 
                             Else
-                                iStr = Trim(Microsoft.VisualBasic.Right(iStr, Len(iStr) - (z - 1)))
+                                strTrimmed = Trim(Microsoft.VisualBasic.Right(strTrimmed, Len(strTrimmed) - (z - 1)))
                                 GoTo leave0
                             End If
 
@@ -110,11 +110,11 @@ leave0:
                     Dim xFile As FileInfo = New FileInfo(strFullFileName)
                     ' FileInfo.MoveTo throws if the target name already exists. The catch shows
                     ' the message and the loop goes on with the next item.
-                    xFile.MoveTo(strFilePath & "\" & Trim(iStr))
+                    xFile.MoveTo(strFilePath & "\" & Trim(strTrimmed))
                     ' The row is updated only after a successful move, so on failure it keeps the
                     ' old names.
-                    liSelectedListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text = strFilePath & "\" & Trim(iStr)
-                    liSelectedListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFileName")).Text = Trim(iStr)
+                    liSelectedListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text = strFilePath & "\" & Trim(strTrimmed)
+                    liSelectedListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFileName")).Text = Trim(strTrimmed)
                     liSelectedListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colStatus")).Text = "Renamed"
                     booFileListDirtyFlag = True
 
@@ -151,10 +151,10 @@ leave0:
         Me.Cursor = Cursors.WaitCursor
 
         Dim liSelectedListViewItem As Object
-        Dim iStr, strTitle As String
+        Dim strTrimmed, strTitle As String
         Dim i, j, z, t As Integer
 
-        iStr = ""
+        strTrimmed = ""
         strTitle = ""
 
         statMainForm.Text = "Please wait..."
@@ -171,21 +171,21 @@ leave0:
                 AddUndoItem(liSelectedListViewItem)
 
                 strTitle = Trim(liSelectedListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagTitle")).Text)
-                iStr = ""
+                strTrimmed = ""
 
                 'find the first char in strTitle
                 For i = 1 To Len(strTitle)
 
                     If (Asc(Mid(strTitle, i, 1)) > 47) And (Asc(Mid(strTitle, i, 1)) < 58) Then 'numeric
                     Else
-                        iStr = Microsoft.VisualBasic.Right(strTitle, Len(strTitle) - (i - 1))
+                        strTrimmed = Microsoft.VisualBasic.Right(strTitle, Len(strTitle) - (i - 1))
                         'trim away any leading separator chars
-                        For z = 1 To Len(iStr)
+                        For z = 1 To Len(strTrimmed)
 
-                            If Mid(iStr, z, 1) = "-" Or Mid(iStr, z, 1) = "_" Or Mid(iStr, z, 1) = "." Or Mid(iStr, z, 1) = " " Then
+                            If Mid(strTrimmed, z, 1) = "-" Or Mid(strTrimmed, z, 1) = "_" Or Mid(strTrimmed, z, 1) = "." Or Mid(strTrimmed, z, 1) = " " Then
 
                             Else
-                                iStr = Trim(Microsoft.VisualBasic.Right(iStr, Len(iStr) - (z - 1)))
+                                strTrimmed = Trim(Microsoft.VisualBasic.Right(strTrimmed, Len(strTrimmed) - (z - 1)))
                                 GoTo leave
                             End If
 
@@ -196,23 +196,23 @@ leave0:
                 Next
 
 leave:
-                ' Also reached by falling out of the loop above. An all-digit title leaves iStr
+                ' Also reached by falling out of the loop above. An all-digit title leaves strTrimmed
                 ' empty, so the title is cleared. This pass strips trailing digits and separators
                 ' the same way, e.g. "01 - Song 2" gives "Song 2" and then "Song".
-                For j = Len(iStr) To 1 Step -1
+                For j = Len(strTrimmed) To 1 Step -1
 
-                    If (Asc(Mid(iStr, j, 1)) > 47) And (Asc(Mid(iStr, j, 1)) < 58) Then 'numeric
+                    If (Asc(Mid(strTrimmed, j, 1)) > 47) And (Asc(Mid(strTrimmed, j, 1)) < 58) Then 'numeric
                     Else
-                        iStr = Microsoft.VisualBasic.Left(iStr, j)
+                        strTrimmed = Microsoft.VisualBasic.Left(strTrimmed, j)
                         'trim away any trailing non alphanum chars
 
-                        For z = Len(iStr) To 1 Step -1
+                        For z = Len(strTrimmed) To 1 Step -1
 
-                            If Mid(iStr, z, 1) = "-" Or Mid(iStr, z, 1) = "_" Or Mid(iStr, z, 1) = "." Or Mid(iStr, z, 1) = " " Then
+                            If Mid(strTrimmed, z, 1) = "-" Or Mid(strTrimmed, z, 1) = "_" Or Mid(strTrimmed, z, 1) = "." Or Mid(strTrimmed, z, 1) = " " Then
 
                             Else
 
-                                iStr = Trim(Microsoft.VisualBasic.Left(iStr, z))
+                                strTrimmed = Trim(Microsoft.VisualBasic.Left(strTrimmed, z))
 
                                 GoTo leave1
                             End If
@@ -226,7 +226,7 @@ leave:
 leave1:
                 ' Only the list is changed here. The file itself is untouched until its tags are
                 ' saved.
-                liSelectedListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagTitle")).Text = Trim(iStr)
+                liSelectedListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagTitle")).Text = Trim(strTrimmed)
                 liSelectedListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colStatus")).Text = "Modified"
 
                 booFileListDirtyFlag = True
