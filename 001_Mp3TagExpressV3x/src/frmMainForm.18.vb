@@ -37,7 +37,7 @@ Partial Public Class frmMainForm
 
         Dim liSelectedListViewItem As Object
         Dim strOldFileName, strFullFileName, strNewFileName, strTrimmed, strTitle, strNewComment, strFilePath As String
-        Dim i, z, t As Integer
+        Dim i, z, intUndoCount As Integer
 
         strOldFileName = ""
         strFullFileName = ""
@@ -51,7 +51,7 @@ Partial Public Class frmMainForm
         Me.Cursor = Cursors.WaitCursor
         Application.DoEvents()
 
-        t = 0
+        intUndoCount = 0
         For Each liSelectedListViewItem In ListViewPlayList.SelectedItems
 
             If liSelectedListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colItemType")).Text = "File" Then
@@ -92,10 +92,10 @@ leave0:
 
                 Try
 
-                    ' Counted just before AddUndoItem, so t always equals the number of undo items
+                    ' Counted just before AddUndoItem, so intUndoCount always equals the number of undo items
                     ' added, even when the move below fails. PushUndoElementsQty relies on that
                     ' count.
-                    t = t + 1
+                    intUndoCount = intUndoCount + 1
 
                     AddUndoItem(liSelectedListViewItem)
 
@@ -131,8 +131,8 @@ leave0:
 
         ' This method only sets the flag and never clears it, so it may already be True from
         ' earlier edits.
-        If booFileListDirtyFlag OrElse t > 0 Then
-            PushUndoElementsQty(t)
+        If booFileListDirtyFlag OrElse intUndoCount > 0 Then
+            PushUndoElementsQty(intUndoCount)
         End If
         statMainForm.Text = ""
 
@@ -152,7 +152,7 @@ leave0:
 
         Dim liSelectedListViewItem As Object
         Dim strTrimmed, strTitle As String
-        Dim i, j, z, t As Integer
+        Dim i, j, z, intUndoCount As Integer
 
         strTrimmed = ""
         strTitle = ""
@@ -161,12 +161,12 @@ leave0:
         Me.Cursor = Cursors.WaitCursor
         Application.DoEvents()
 
-        t = 0
+        intUndoCount = 0
         For Each liSelectedListViewItem In ListViewPlayList.SelectedItems
 
             If liSelectedListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colItemType")).Text = "File" Then
 
-                t = t + 1
+                intUndoCount = intUndoCount + 1
 
                 AddUndoItem(liSelectedListViewItem)
 
@@ -238,7 +238,7 @@ leave1:
         Next
 
         If booFileListDirtyFlag Then
-            PushUndoElementsQty(t)
+            PushUndoElementsQty(intUndoCount)
         End If
 
         statMainForm.Text = ""
