@@ -23,7 +23,7 @@ Partial Public Class frmMainForm
         Dim intCnt1 As Integer
         Dim item As Object
         Dim intReplaceQty As Integer
-        Dim intRemoved As Integer
+        Dim intUndoCount As Integer
         If ListViewPlayList.SelectedItems.Count = 0 Then
             MsgBox("Select some files before using this feature.")
             Exit Sub
@@ -54,12 +54,12 @@ Partial Public Class frmMainForm
         Me.Cursor = Cursors.WaitCursor
         ' Lets the status text and wait cursor repaint before the loop begins.
         Application.DoEvents()
-        intRemoved = 0
+        intUndoCount = 0
         For Each item In ListViewPlayList.SelectedItems
             ' Rows of any other type are left unchanged and are not counted for undo.
             If item.SubItems(GetListViewColIdx(ListViewPlayList, "colItemType")).Text = "File" Then
-                intRemoved = intRemoved + 1
-                ' The undo snapshot is taken before any column changes. intRemoved counts these
+                intUndoCount = intUndoCount + 1
+                ' The undo snapshot is taken before any column changes. intUndoCount counts these
                 ' snapshots so PushUndoElementsQty can group this whole run.
                 AddUndoItem(item)
                 strArtist = Trim(item.SubItems(GetListViewColIdx(ListViewPlayList, "colTagArtist")).Text)
@@ -139,7 +139,7 @@ Partial Public Class frmMainForm
         Next
         If booFileListDirtyFlag = True Then
             ' The quantity passed must match the number of AddUndoItem calls made in this run.
-            PushUndoElementsQty(intRemoved)
+            PushUndoElementsQty(intUndoCount)
         End If
         statMainForm.Text = ""
         Me.Cursor = Cursors.Arrow
