@@ -8,7 +8,7 @@ Partial Public Class frmMainForm
     ''' each selected "File" row, recording undo data first and marking the row Modified.
     ''' </summary>
     Private Sub TrimSpecialCharacters()
-        Dim strTmp As String
+        Dim strArtistTmp As String
         Dim strAlbumTmp As String
         Dim strTitleTmp As String
         Dim strFileNameTmp As String
@@ -40,7 +40,7 @@ Partial Public Class frmMainForm
         strTitle = ""
         strFileName = ""
         strFullFilePath = ""
-        strTmp = ""
+        strArtistTmp = ""
         strAlbumTmp = ""
         strTitleTmp = ""
         strFileNameTmp = ""
@@ -67,7 +67,7 @@ Partial Public Class frmMainForm
                 strTitle = Trim(item.SubItems(GetListViewColIdx(ListViewPlayList, "colTagTitle")).Text)
                 strFullFilePath = item.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text
                 strFileName = item.SubItems(GetListViewColIdx(ListViewPlayList, "colFileName")).Text
-                strTmp = strArtist
+                strArtistTmp = strArtist
                 strAlbumTmp = strAlbum
                 strTitleTmp = strTitle
                 strFileNameTmp = strFileName
@@ -79,10 +79,10 @@ Partial Public Class frmMainForm
                     For intCnt1 = 0 To intReplaceQty
                         If frmTrimmingOptionsLocal.arrReplaceTypesEnabled(intCnt1) = True Then
                             strReplaceStr = FillString(frmTrimmingOptionsLocal.arrReplaceTypes(intCnt1), frmTrimmingOptionsLocal.arrReplaceQty(intCnt1))
-                            strTmp = strTmp.Replace(strReplaceStr, frmTrimmingOptionsLocal.arrReplaceValues(intCnt1))
+                            strArtistTmp = strArtistTmp.Replace(strReplaceStr, frmTrimmingOptionsLocal.arrReplaceValues(intCnt1))
                         End If
                     Next
-                    item.SubItems(GetListViewColIdx(ListViewPlayList, "colTagArtist")).Text = Trim(strTmp)
+                    item.SubItems(GetListViewColIdx(ListViewPlayList, "colTagArtist")).Text = Trim(strArtistTmp)
                 End If
                 If frmTrimmingOptionsLocal.arrReplaceInEnabled(1) = True Then
                     For intCnt1 = 0 To intReplaceQty
