@@ -152,8 +152,8 @@ Partial Public Class frmMainForm
                                     ' .mp". Trimming every digit and separator then leaves only
                                     ' "mp", which means nothing but numbers and separators is left
                                     ' before the extension.
-                                    Dim str1 As String = TrimExtra(Microsoft.VisualBasic.Left(strRemoveResult_NewFileName, Len(strRemoveResult_NewFileName) - 1), True)
-                                    If LCase(str1) = "mp" Then
+                                    Dim strTrimmed As String = TrimExtra(Microsoft.VisualBasic.Left(strRemoveResult_NewFileName, Len(strRemoveResult_NewFileName) - 1), True)
+                                    If LCase(strTrimmed) = "mp" Then
                                         Dim strNums As String = ""
                                         For i As Integer = 1 To Len(strFileName) - 1
                                             If Mid(strFileName, i, 3) = ".mp" Then Exit For
@@ -235,7 +235,7 @@ Partial Public Class frmMainForm
     '---Strips leading digits and separators from the Tag artist\album\title or mp3 file name; with booTrimAll removes every digit and separator---
     Private Function TrimExtra(ByVal strInputText As String, _
                                ByVal booTrimAll As Boolean) As String
-        Dim i As Integer, str1 As String = "", str2 As String = ""
+        Dim i As Integer, strTrimmed As String = "", str2 As String = ""
         '---Find the first char after we pass everything comming beofre it ---
         If booTrimAll Then
             For i = 1 To Len(strInputText)
@@ -247,23 +247,23 @@ Partial Public Class frmMainForm
                     (Mid(strInputText, i, 1) = "}") Or _
                     (Mid(strInputText, i, 1) = " ") Then
                 Else
-                    str1 = str1 & Mid(strInputText, i, 1)
+                    strTrimmed = strTrimmed & Mid(strInputText, i, 1)
                 End If
             Next i
             ' In this mode the result can be empty, with no fallback to the input. The empty-title
             ' and "mp" checks rely on that.
-            Return Trim(str1)
+            Return Trim(strTrimmed)
         Else
             ' Leading digits are skipped first, then leading "-", "_", "." and spaces. For
             ' example, "07_-_Name" becomes "Name". Braces are only removed in the trim-all mode.
             For i = 1 To Len(strInputText)
                 If Asc(Mid(strInputText, i, 1)) > 47 And Asc(Mid(strInputText, i, 1)) < 58 Then
                 Else
-                    str1 = Microsoft.VisualBasic.Right(strInputText, Len(strInputText) - (i - 1))
-                    For j As Integer = 1 To Len(str1)
-                        If (Mid(str1, j, 1) = "-" Or Mid(str1, j, 1) = "_" Or Mid(str1, j, 1) = "." Or Mid(str1, j, 1) = " ") Then
+                    strTrimmed = Microsoft.VisualBasic.Right(strInputText, Len(strInputText) - (i - 1))
+                    For j As Integer = 1 To Len(strTrimmed)
+                        If (Mid(strTrimmed, j, 1) = "-" Or Mid(strTrimmed, j, 1) = "_" Or Mid(strTrimmed, j, 1) = "." Or Mid(strTrimmed, j, 1) = " ") Then
                         Else
-                            str1 = Trim(Microsoft.VisualBasic.Right(str1, Len(str1) - (j - 1)))
+                            strTrimmed = Trim(Microsoft.VisualBasic.Right(strTrimmed, Len(strTrimmed) - (j - 1)))
                             Exit For
                         End If
                     Next
@@ -273,10 +273,10 @@ Partial Public Class frmMainForm
         End If
         ' In leading-only mode the input is returned unchanged when nothing was found after the
         ' digits, for example a text made of digits only.
-        If Len(str1) = 0 Then
+        If Len(strTrimmed) = 0 Then
             Return strInputText
         Else
-            Return str1
+            Return strTrimmed
         End If
     End Function
 #End Region
