@@ -206,15 +206,15 @@ Partial Public Class frmMainForm
     Function RemoveString(ByVal strInputString As String, ByVal strStringToRemove As String) As String
         Dim strOutputString As String = ""
         Dim strPatternInputString As String = ""
-        Dim i As Integer, j As Integer = 0
+        Dim i As Integer, intMatchCount As Integer = 0
         For i = 1 To strInputString.Length
             strPatternInputString = Mid(strInputString, i, strStringToRemove.Length)
-            ' Only the first case-insensitive match is skipped, because j stops any later match.
+            ' Only the first case-insensitive match is skipped, because intMatchCount stops any later match.
             ' For example, removing "band" from "Band - Band Song" gives " - Band Song". The other
             ' characters keep their case and spacing.
-            If LCase(strPatternInputString) = LCase(strStringToRemove) And j = 0 Then
+            If LCase(strPatternInputString) = LCase(strStringToRemove) And intMatchCount = 0 Then
                 i = i + (strStringToRemove.Length - 1)
-                j = j + 1
+                intMatchCount = intMatchCount + 1
             Else
                 ' Near the end the window is shorter than the search text, so the rest of the
                 ' input is appended as it is and the loop stops. If there is no match, the whole
