@@ -235,7 +235,7 @@ Partial Public Class frmMainForm
     '---Strips leading digits and separators from the Tag artist\album\title or mp3 file name; with booTrimAll removes every digit and separator---
     Private Function TrimExtra(ByVal strInputText As String, _
                                ByVal booTrimAll As Boolean) As String
-        Dim i As Integer, strTrimmed As String = "", str2 As String = ""
+        Dim i As Integer, strTrimmed As String = ""
         '---Find the first char after we pass everything comming beofre it ---
         If booTrimAll Then
             For i = 1 To Len(strInputText)
