@@ -348,7 +348,7 @@ Module MainInit
         End Try
     End Sub
 
-    Dim k As Mutex 'kept at module level to prevent garbage collection from destroying it prematurely
+    Dim mtxSingleInstance As Mutex 'kept at module level to prevent garbage collection from destroying it prematurely
 
     ''' <summary>
     ''' Returns False by default when this process owns the mutex, so a second instance only ever
@@ -357,11 +357,11 @@ Module MainInit
     Function IsDuplicateInstance() As Boolean
         ' Passing True asks for initial ownership of a mutex named after the product. If another
         ' process already holds that name, ownership is not granted, and the 10 ms WaitOne below
-        ' times out. The field k keeps the mutex owned until this process exits.
-        k = New Mutex(True, Application.ProductName) 'If we already have a mutex object, we are not the first instance. (Must be done only once)
+        ' times out. The field mtxSingleInstance keeps the mutex owned until this process exits.
+        mtxSingleInstance = New Mutex(True, Application.ProductName) 'If we already have a mutex object, we are not the first instance. (Must be done only once)
 
         'Check if the Mutex already exists for another instance
-        If Not k.WaitOne(10, False) Then
+        If Not mtxSingleInstance.WaitOne(10, False) Then
             'Another instance is already running, find it by it's MainWindowTitle
             On Error Resume Next
             ' AppActivate finds the other copy by window title. On Error Resume Next lets a failed
