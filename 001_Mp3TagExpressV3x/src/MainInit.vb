@@ -377,16 +377,16 @@ Module MainInit
     ''' A value containing any of . / \ : is treated as already formatted and is returned as it is.
     ''' </summary>
     Private Function ConvertStringToDate(ByVal s As String) As String
-        Dim i As Integer
-        Dim t As Integer
-        Dim z As Integer
-        Dim x As Integer
+        Dim iDotPos As Integer
+        Dim iSlashPos As Integer
+        Dim iBackslashPos As Integer
+        Dim iColonPos As Integer
         Try
-            i = s.IndexOf(".")
-            t = s.IndexOf("/")
-            z = s.IndexOf("\")
-            x = s.IndexOf(":")
-            If ((i > -1) Or (t > -1) Or (z > -1) Or (x > -1)) Then
+            iDotPos = s.IndexOf(".")
+            iSlashPos = s.IndexOf("/")
+            iBackslashPos = s.IndexOf("\")
+            iColonPos = s.IndexOf(":")
+            If ((iDotPos > -1) Or (iSlashPos > -1) Or (iBackslashPos > -1) Or (iColonPos > -1)) Then
                 ConvertStringToDate = s
                 Exit Function
             Else
