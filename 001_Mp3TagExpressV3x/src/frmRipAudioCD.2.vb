@@ -238,10 +238,10 @@ Partial Public Class frmRipAudioCD
 
     'Routine to handle Windows message
     Protected Overrides Sub WndProc(ByRef m As Message)
-        Dim vDeviceType As Integer
+        Dim iDeviceEvent As Integer
         Dim qq As IntPtr
-        Dim strV As String
-        Dim strL As String
+        Dim strArrivedDrive As String
+        Dim strRemovedDrive As String
         Const WM_DEVICECHANGE As Integer = &H219        'Device change event
         Const DBT_DEVICEARRIVAL As Integer = &H8000     'Device has been added
         Const DBT_DEVICEQUERYREMOVE As Integer = &H8001 'Request to remove a device
@@ -256,18 +256,18 @@ Partial Public Class frmRipAudioCD
                 qq = m.WParam
                 ' WParam carries the DBT event code. ToInt32 throws on 64-bit if the value is
                 ' outside Int32 range, but the DBT codes handled here fit.
-                vDeviceType = qq.ToInt32
-                Select Case vDeviceType
+                iDeviceEvent = qq.ToInt32
+                Select Case iDeviceEvent
                     Case DBT_DEVICEARRIVAL
                         'Device added
                         m.Msg = 0
                         ' Msg is cleared first, so both the data lookup and the base handler
                         ' receive this message with Msg 0, and the base never acts on a device
                         ' arrival.
-                        strV = GlobalFunctions.GetDeviceMediaChangedEventData(m, vDeviceType)
+                        strArrivedDrive = GlobalFunctions.GetDeviceMediaChangedEventData(m, iDeviceEvent)
                         ' Only the first character is kept, which is the drive letter the insert
                         ' handler expects.
-                        CDInserted_Event(Strings.Left(strV, 1))
+                        CDInserted_Event(Strings.Left(strArrivedDrive, 1))
 
                     ' Query-remove and remove-failed take no action and fall through to the base
                     ' handler unchanged.
@@ -278,15 +278,15 @@ Partial Public Class frmRipAudioCD
                     Case DBT_DEVICEMOVEPENDING
                         'Device currently being removed
                         'Disk is currently bein ejected here
-                        Me.tsLblStatus.Text = "Disk Ejecting in Drive " & Strings.Left(GlobalFunctions.GetDeviceMediaChangedEventData(m, vDeviceType), 1) & " ..."
+                        Me.tsLblStatus.Text = "Disk Ejecting in Drive " & Strings.Left(GlobalFunctions.GetDeviceMediaChangedEventData(m, iDeviceEvent), 1) & " ..."
                         ' Pumps messages so the ejecting status paints before the removal-complete
                         ' message arrives.
                         Application.DoEvents()
                     Case DBT_DEVICEREMOVECOMPLETE
                         'Device removal is completed
                         m.Msg = 0
-                        strL = GlobalFunctions.GetDeviceMediaChangedEventData(m, vDeviceType)
-                        CDRemoved_Event(Strings.Left(strL, 1))
+                        strRemovedDrive = GlobalFunctions.GetDeviceMediaChangedEventData(m, iDeviceEvent)
+                        CDRemoved_Event(Strings.Left(strRemovedDrive, 1))
                 End Select
 
             ' A message equal to MessageID is answered with a result of 1 and returns without
