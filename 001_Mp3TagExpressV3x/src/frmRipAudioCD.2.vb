@@ -246,7 +246,7 @@ Partial Public Class frmRipAudioCD
         Const DBT_DEVICEARRIVAL As Integer = &H8000     'Device has been added
         Const DBT_DEVICEQUERYREMOVE As Integer = &H8001 'Request to remove a device
         Const DBT_DEVICEQUERYREMOVEFAILED As Integer = &H8002  'Remove failed
-        Const DBT_DEVICEMOVEPENDING As Integer = &H8003  'About to remove device
+        Const DBT_DEVICEREMOVEPENDING As Integer = &H8003  'About to remove device
         Const DBT_DEVICEREMOVECOMPLETE As Integer = &H8004  'Device removed
         'Watch for messages
         Select Case m.Msg
@@ -275,7 +275,7 @@ Partial Public Class frmRipAudioCD
 
                     Case DBT_DEVICEQUERYREMOVEFAILED
 
-                    Case DBT_DEVICEMOVEPENDING
+                    Case DBT_DEVICEREMOVEPENDING
                         'Device currently being removed
                         'Disk is currently bein ejected here
                         Me.tsLblStatus.Text = "Disk Ejecting in Drive " & Strings.Left(GlobalFunctions.GetDeviceMediaChangedEventData(m, iDeviceEvent), 1) & " ..."
