@@ -165,9 +165,9 @@ Partial Public Class frmRipAudioCD
         ' The save prompt appears only when options changed. Window placement is written further
         ' down regardless of the answer.
         If m_booOptionsChanged Then
-            Dim DR As DialogResult
-            DR = CType(MsgBox("Do you want to save your current settings?", MsgBoxStyle.YesNo), DialogResult)
-            If DR = DialogResult.Yes Then
+            Dim dlgResult As DialogResult
+            dlgResult = CType(MsgBox("Do you want to save your current settings?", MsgBoxStyle.YesNo), DialogResult)
+            If dlgResult = DialogResult.Yes Then
                 SaveRipperPreferences()
             End If
         End If
