@@ -345,55 +345,55 @@ Partial Public Class frmRipAudioCD
 
     'Set custom events for buttons
     Private Sub SetAlternateButtonMouseOverColors(ByVal ctl As Control)
-        Dim c As Control
-        For Each c In ctl.Controls
-            If TypeOf c Is Button Then
-                AddHandler c.MouseEnter, AddressOf MouseEnterEvent
-                AddHandler c.MouseLeave, AddressOf MouseLeaveEvent
+        Dim ctlFormControl As Control
+        For Each ctlFormControl In ctl.Controls
+            If TypeOf ctlFormControl Is Button Then
+                AddHandler ctlFormControl.MouseEnter, AddressOf MouseEnterEvent
+                AddHandler ctlFormControl.MouseLeave, AddressOf MouseLeaveEvent
             End If
         Next
     End Sub
 
     Private Sub MouseEnterEvent(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim a As Control = CType(sender, Control)
-        a.ForeColor = Color.Black
-        a.BackColor = GlbAppVars.clrBtnHoverColor
-        a = Nothing
+        Dim activebutton As Control = CType(sender, Control)
+        activebutton.ForeColor = Color.Black
+        activebutton.BackColor = GlbAppVars.clrBtnHoverColor
+        activebutton = Nothing
     End Sub
 
 
     Private Sub MouseLeaveEvent(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim b As Control = CType(sender, Control)
+        Dim activebutton As Control = CType(sender, Control)
         ' Text and Tag are read late-bound through Object. Save and Apply buttons use Tag as a
         ' Boolean, and a Tag that cannot convert falls to the catch and turns Silver.
         If sender.Text = "Save" Or sender.Text = "Apply" Then
-            b.ForeColor = Color.FromKnownColor(KnownColor.ControlText)
+            activebutton.ForeColor = Color.FromKnownColor(KnownColor.ControlText)
             Try
                 If sender.Tag Then
-                    b.BackColor = Color.MediumSeaGreen
+                    activebutton.BackColor = Color.MediumSeaGreen
                 End If
             Catch ex As Exception
-                b.BackColor = Color.Silver
+                activebutton.BackColor = Color.Silver
             End Try
         ElseIf sender.Text = "Cancel" Then
             Try
                 ' For Cancel, a Tag that converts to True gives Tomato. False or Nothing gives
                 ' Silver, and a Tag that cannot convert also ends Silver.
                 If sender.Tag = True Then
-                    b.BackColor = Color.Tomato
+                    activebutton.BackColor = Color.Tomato
                 Else
-                    b.BackColor = Color.Silver
+                    activebutton.BackColor = Color.Silver
                 End If
             Catch ex As Exception
-                b.ForeColor = Color.FromKnownColor(KnownColor.ControlText)
-                b.BackColor = Color.Silver
+                activebutton.ForeColor = Color.FromKnownColor(KnownColor.ControlText)
+                activebutton.BackColor = Color.Silver
             End Try
         Else
             ' Every other button returns to Silver on leave, whatever its colour was before the
             ' hover.
-            b.BackColor = Color.Silver
+            activebutton.BackColor = Color.Silver
         End If
-        b = Nothing
+        activebutton = Nothing
     End Sub
 
     Public ReadOnly Property IsRippingInProgress() As Boolean
