@@ -172,7 +172,7 @@ Partial Public Class frmRipAudioCD
             End If
         End If
 
-        'HOTFIX 1.0.5.1 - Window position saving to ini file
+        'Window position saving to ini file
         GlbAppVars.structRipAudioCDPreferences.ifrmRipAudioCDLeft = Me.Left
         GlbAppVars.structRipAudioCDPreferences.ifrmRipAudioCDTop = Me.Top
         GlbAppVars.structRipAudioCDPreferences.ifrmRipAudioCDWidth = Me.Width

@@ -67,7 +67,6 @@ Partial Public Class frmRipAudioCD
         'Keep track of our base path
         m_strBasePath = GlbAppVars.structRipAudioCDPreferences.strBasePath
         ''''''''''''''''''''''''''''''''''''''
-        '' fix bug 2010-09-13
         ''         Apparently EasyBitRate is not storing/loading correctly
         ''         from the Ripper preferences ini file.
         ''''''''''''''''''''''''''''''''''''''
@@ -124,7 +123,6 @@ Partial Public Class frmRipAudioCD
         'Keep track of our base path
         GlbAppVars.structRipAudioCDPreferences.strBasePath = m_strBasePath
         ''''''''''''''''''''''''''''''''''''''
-        '' fix bug 2010-09-13
         ''         Apparently EasyBitRate is not storing/loading correctly
         ''         from the Ripper preferences ini file.
         ''''''''''''''''''''''''''''''''''''''
@@ -490,7 +488,7 @@ Partial Public Class frmRipAudioCD
 
         End If
 
-        'Reset the progressbar2 stop value to intNumberOfTracksToProcess (bug #14)
+        'Reset the progressbar2 stop value to intNumberOfTracksToProcess
         ProgressBar2.Maximum = intNumberOfTracksToProcess
 
         'Startup the ripping job

@@ -92,7 +92,7 @@ Partial Public Class frmRipAudioCD
     Private m_strBasePath As String = ""
     Private m_strSaveBasePath As String = ""
     Private m_strCurrentMP3Track As String
-    Private m_MPEGVersion As String '20060131 - code changes - chnged back to string
+    Private m_MPEGVersion As String
     Private m_BitRate As String
     Private m_IsCopyRight As Boolean
     Private m_IsCRC As Boolean
