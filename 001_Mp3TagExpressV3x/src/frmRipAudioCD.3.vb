@@ -573,16 +573,16 @@ Partial Public Class frmRipAudioCD
                     Try
                         ' setup wave format object and stream for writing
                         ' and the wavewriter used to store the binary audio data (.wav)
-                        Dim m_WaveFormat As New WaveLib.WaveFormat(44100, 16, 2)
-                        Dim m_fs As Stream
+                        Dim waveFormat As New WaveLib.WaveFormat(44100, 16, 2)
+                        Dim fsWave As Stream
                         ' FileMode.Create overwrites an existing file. Two checked tracks
                         ' whose cleaned titles match, with prefixing off, write to the same
                         ' file, and the later one replaces the earlier.
-                        m_fs = New FileStream(strTargetFileNameWav, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+                        fsWave = New FileStream(strTargetFileNameWav, System.IO.FileMode.Create, System.IO.FileAccess.Write)
 
                         Try
 
-                            m_Writer = New Yeti.MMedia.WaveWriter(m_fs, m_WaveFormat)
+                            m_Writer = New Yeti.MMedia.WaveWriter(fsWave, waveFormat)
 
                             Try
                                 ' read audio data from selected track
@@ -596,12 +596,12 @@ Partial Public Class frmRipAudioCD
                                                     AddressOf CdReadProgress) > 0 Then
                                     ' figure out how long it took
                                     Dim time_take As System.TimeSpan = System.DateTime.Now - tstart
-                                    Dim rate As Double = m_drive.TrackSize(intCDTrackId) / time_take.TotalSeconds / m_WaveFormat.nAvgBytesPerSec
+                                    Dim rate As Double = m_drive.TrackSize(intCDTrackId) / time_take.TotalSeconds / waveFormat.nAvgBytesPerSec
                                     ' The writer and stream are closed before the WAV is
                                     ' encoded or deleted, so the file is no longer held open
                                     ' when Kill or CompressFile reach it.
                                     m_Writer.Close()
-                                    m_fs.Close()
+                                    fsWave.Close()
 
                                     ' A cancel is detected only after the whole track has been
                                     ' read. The WAV just written is deleted, along with any
@@ -700,7 +700,7 @@ Partial Public Class frmRipAudioCD
                                     ' the loop goes on to the next checked track. The job is
                                     ' not stopped.
                                     m_Writer.Close()
-                                    m_fs.Close()
+                                    fsWave.Close()
                                     tsLblStatus.Text = String.Format("There was an error reading track {0}", intCDTrackId)
                                     UpdateEventLog(txtStatus, tsLblStatus.Text)
 
@@ -726,7 +726,7 @@ Partial Public Class frmRipAudioCD
                                 m_Writer = Nothing
                             End Try
                         Finally
-                            m_fs.Close()
+                            fsWave.Close()
                         End Try
                     Finally
                         'unlock the CD from the OS
