@@ -540,9 +540,9 @@ Partial Public Class frmRipAudioCD
 
                 ' {00} is format item 0 with no padding, so track 3 on "D:\" gives
                 ' "D:\Track3.cda", not "Track03". CreateListViewItem slices this exact shape.
-                Dim p_lviThisTrack As ListViewItem = CreateListViewItem(String.Format(path & "Track{00}.cda", I), I - 1, cdEntry, strCDTrackTime)
+                Dim lviThisTrack As ListViewItem = CreateListViewItem(String.Format(path & "Track{00}.cda", I), I - 1, cdEntry, strCDTrackTime)
 
-                lvDiscContents.Items.Add(p_lviThisTrack)
+                lvDiscContents.Items.Add(lviThisTrack)
             End If
         Next
         Dim strTotalPlayTime As String
