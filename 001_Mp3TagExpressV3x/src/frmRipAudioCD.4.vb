@@ -563,7 +563,7 @@ Partial Public Class frmRipAudioCD
 
         Dim shortName As String = Path.GetFileName(songPath)
         Dim track As Freedb.Track
-        Dim count As Integer = trackNumber + 1
+        Dim iTrackNo As Integer = trackNumber + 1
         Dim lvItem As New ListViewItem(songPath)
 
         lvItem.Checked = True
@@ -582,7 +582,7 @@ Partial Public Class frmRipAudioCD
         End If
 
         lvItem.SubItems.Add(p_strCDTrackTime)
-        lvItem.SubItems.Add(count.ToString)
+        lvItem.SubItems.Add(iTrackNo.ToString)
         Return lvItem
     End Function
 
