@@ -140,7 +140,7 @@ Partial Public Class frmRipAudioCD
 
     Private Function LoadCD() As Boolean
 
-        Dim booDiscFoundAtFreedbCall As Boolean = False
+        Dim booFreedbReachable As Boolean = False
         Dim booNoErrors As Boolean = True
         UpdateEventLog(txtStatus, "")
         tsLblStatus.Text = "Refreshing disc in drive " & m_CurrentDrive
@@ -168,7 +168,7 @@ Partial Public Class frmRipAudioCD
             ' Fetching the site list serves as the connectivity check. The flag means the server
             ' answered; no disc has been looked up yet.
             m_freedb.GetSites(fdbSites)
-            booDiscFoundAtFreedbCall = True
+            booFreedbReachable = True
         Catch ex As Exception
             tsLblStatus.Text = "Error accessing Freedb,"
             UpdateEventLog(txtStatus, tsLblStatus.Text)
@@ -196,7 +196,7 @@ Partial Public Class frmRipAudioCD
 
         ' Without the server, tracks are still listed using names built from the file paths, and
         ' the method returns False.
-        If booDiscFoundAtFreedbCall = False Then
+        If booFreedbReachable = False Then
 
             Application.DoEvents()
             'If we get here, theree was an error accessing freedb. Get the CD contents, enable the buttons and controls
