@@ -12,8 +12,8 @@ Public Class clsFSSearch
     ''' </summary>
     Public Function RecursiveSearch(ByVal arrFileTypes() As String, ByVal origDir As String, ByVal booTopLevel As Boolean) As Collection
         Dim objFolder As DirectoryInfo
-        Dim GetSubfolders() As DirectoryInfo
-        Dim GetFiles() As FileInfo
+        Dim arrSubfolders() As DirectoryInfo
+        Dim arrFiles() As FileInfo
         Dim subfolder As DirectoryInfo
         Dim AFile As FileInfo
         Dim i As Int32
@@ -22,14 +22,14 @@ Public Class clsFSSearch
         ' Only the top-level call lets the UI process messages.
         If booTopLevel Then System.Windows.Forms.Application.DoEvents()
         objFolder = New DirectoryInfo(origDir)
-        GetFiles = objFolder.GetFiles
-        GetSubfolders = objFolder.GetDirectories
+        arrFiles = objFolder.GetFiles
+        arrSubfolders = objFolder.GetDirectories
         ' Subfolders are searched before this folder's own files, so deeper files come first.
-        For Each subfolder In GetSubfolders
+        For Each subfolder In arrSubfolders
             RecursiveSearch(arrFileTypes, subfolder.FullName, False)
             iFoldersProcessed = iFoldersProcessed + 1
         Next
-        For Each AFile In GetFiles
+        For Each AFile In arrFiles
             For i = 0 To arrFileTypes.Length - 1
                 ' Extensions include the leading dot, so types look like ".mp3"; case is ignored.
                 If LCase(AFile.Extension.ToString) = LCase(arrFileTypes(i)) Then
