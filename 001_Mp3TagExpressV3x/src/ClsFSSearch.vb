@@ -33,9 +33,7 @@ Public Class clsFSSearch
             For i = 0 To arrFileTypes.Length - 1
                 ' Extensions include the leading dot, so types look like ".mp3"; case is ignored.
                 If LCase(AFile.Extension.ToString) = LCase(arrFileTypes(i)) Then
-                    Dim vFile As Object = New Object
-                    vFile = AFile.FullName
-                    colRecursiveSearchResults.Add(vFile)
+                    colRecursiveSearchResults.Add(AFile.FullName)
                     ' A type listed twice still adds the file once.
                     Exit For
                 End If
