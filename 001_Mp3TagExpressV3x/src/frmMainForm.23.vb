@@ -165,24 +165,24 @@ Partial Public Class frmMainForm
                             strTagValue = objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagArtist")).Text
                             ' ProperCase capitalises the first letter of each word and lowercases
                             ' the rest, so "the BEATLES" becomes "The Beatles".
-                            objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagArtist")).Text = StrConv(CType(strTagValue, String), VbStrConv.ProperCase)
+                            objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagArtist")).Text = StrConv(strTagValue, VbStrConv.ProperCase)
                         Case "Album"
                             strTagValue = objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagAlbum")).Text
-                            objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagAlbum")).Text = StrConv(CType(strTagValue, String), VbStrConv.ProperCase)
+                            objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagAlbum")).Text = StrConv(strTagValue, VbStrConv.ProperCase)
                         Case "Title"
                             strTagValue = objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagTitle")).Text
-                            objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagTitle")).Text = StrConv(CType(strTagValue, String), VbStrConv.ProperCase)
+                            objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagTitle")).Text = StrConv(strTagValue, VbStrConv.ProperCase)
                         Case "File"
                             strFilePath = objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text
                             strFilePath = GetFilePath(objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text)
                             strFilename = objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFileName")).Text
-                            strTagValue = StrConv(CType(strFilename, String), VbStrConv.ProperCase)
+                            strTagValue = StrConv(strFilename, VbStrConv.ProperCase)
                             ' ProperCase also capitalises the extension, so the last three
                             ' characters are replaced by the lowercased extension from
                             ' GetFileExtension. For example, "my song.mp3" becomes "My Song.Mp3"
                             ' (11 characters), Left keeps "My Song." (8 characters), and the
                             ' extension is appended in lower case.
-                            strTagValue = Microsoft.VisualBasic.Left(strTagValue, strTagValue.Length - 3) & LCase(GetFileExtension(CType(strTagValue, String), 3))
+                            strTagValue = Microsoft.VisualBasic.Left(strTagValue, strTagValue.Length - 3) & LCase(GetFileExtension(strTagValue, 3))
                             Try
                                 ' Playback of this file is stopped first, matched on the full
                                 ' path, so the move is not attempted while the player has the file
@@ -195,9 +195,9 @@ Partial Public Class frmMainForm
                                 ' The list view is updated only after MoveTo succeeds. If the move
                                 ' throws, the row keeps its old names and the error is shown for
                                 ' that file only.
-                                objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFileName")).Text = CType(strTagValue, String)
-                                objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text = CType(strFilePath & "\" & strTagValue, String)
-                                objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colStatus")).Text = CType("Modified", String)
+                                objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFileName")).Text = strTagValue
+                                objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text = strFilePath & "\" & strTagValue
+                                objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colStatus")).Text = "Modified"
                                 booFileListDirtyFlag = True
                             Catch objError As Exception
                                 MsgBox("Error Renaming: " & strFilename & vbCrLf & objError.Message)
@@ -205,28 +205,28 @@ Partial Public Class frmMainForm
                         Case "All"
                             '----- ARTIST -----
                             strTagValue = objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagArtist")).Text
-                            objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagArtist")).Text = StrConv(CType(strTagValue, String), VbStrConv.ProperCase)
+                            objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagArtist")).Text = StrConv(strTagValue, VbStrConv.ProperCase)
                             '----- ALBUM -----
                             strTagValue = objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagAlbum")).Text
-                            objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagAlbum")).Text = StrConv(CType(strTagValue, String), VbStrConv.ProperCase)
+                            objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagAlbum")).Text = StrConv(strTagValue, VbStrConv.ProperCase)
                             '----- TITLE -----
                             strTagValue = objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagTitle")).Text
-                            objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagTitle")).Text = StrConv(CType(strTagValue, String), VbStrConv.ProperCase)
+                            objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colTagTitle")).Text = StrConv(strTagValue, VbStrConv.ProperCase)
                             '----- FILE -----
                             strFilePath = objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text
                             strFilePath = GetFilePath(objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text)
                             strFilename = objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFileName")).Text
-                            strTagValue = StrConv(CType(strFilename, String), VbStrConv.ProperCase)
-                            strTagValue = Microsoft.VisualBasic.Left(strTagValue, strTagValue.Length - 3) & LCase(GetFileExtension(CType(strTagValue, String), 3))
+                            strTagValue = StrConv(strFilename, VbStrConv.ProperCase)
+                            strTagValue = Microsoft.VisualBasic.Left(strTagValue, strTagValue.Length - 3) & LCase(GetFileExtension(strTagValue, 3))
                             Try
                                 If strCurrPlayingFile = objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text Then
                                     PlayMp3FileStop()
                                 End If
                                 objFileInfo = New IO.FileInfo(CType(objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text, String))
                                 objFileInfo.MoveTo(strFilePath & "\" & strTagValue)
-                                objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFileName")).Text = CType(strTagValue, String)
-                                objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text = CType(strFilePath & "\" & strTagValue, String)
-                                objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colStatus")).Text = CType("Renamed", String)
+                                objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFileName")).Text = strTagValue
+                                objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colFullFileName")).Text = strFilePath & "\" & strTagValue
+                                objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colStatus")).Text = "Renamed"
                                 booFileListDirtyFlag = True
                             Catch objError As Exception
                                 MsgBox("Error Renaming: " & strFilename & vbCrLf & objError.Message)
@@ -235,7 +235,7 @@ Partial Public Class frmMainForm
                     ' Every processed File row ends up with status "Modified", which replaces the
                     ' "Renamed" set in the All branch. The row is also counted in the return value
                     ' and sets the dirty flag even when its rename failed.
-                    objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colStatus")).Text = CType("Modified", String)
+                    objListViewItem.SubItems(GetListViewColIdx(ListViewPlayList, "colStatus")).Text = "Modified"
                     booFileListDirtyFlag = True
                     intReplaceTextQty = intReplaceTextQty + 1
                 End If
