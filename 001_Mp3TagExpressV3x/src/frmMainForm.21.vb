@@ -265,20 +265,20 @@ Partial Public Class frmMainForm
                 Bitrate = ultraID3.FirstMPEGFrameInfo.Bitrate
                 Mode = ""
                 Select Case ultraID3.FirstMPEGFrameInfo.Mode
-                    Case CType(ModeTypes.DualChannel, ModeTypes)
+                    Case ModeTypes.DualChannel
                         Mode = "Dual"
 
                     ' Joint stereo and plain stereo both show as Stereo.
-                    Case CType(ModeTypes.JointStereo, ModeTypes)
+                    Case ModeTypes.JointStereo
                         Mode = "Stereo"
 
-                    Case CType(ModeTypes.SingleChannel, ModeTypes)
+                    Case ModeTypes.SingleChannel
                         Mode = "Mono"
 
-                    Case CType(ModeTypes.Stereo, ModeTypes)
+                    Case ModeTypes.Stereo
                         Mode = "Stereo"
 
-                    Case CType(ModeTypes.Unknown, ModeTypes)
+                    Case ModeTypes.Unknown
                         Mode = "Unknown"
 
                 End Select
