@@ -408,7 +408,7 @@ Partial Public Class frmRipAudioCD
             ' This reaches into EditMp3Writer1 by child control names. If "tabControl1",
             ' "tabPage2" or "comboBoxBitRate" is renamed there, a lookup returns Nothing and
             ' the cast or .Text call throws.
-            Dim subtobject As System.Windows.Forms.Control = CType(Me.EditMp3Writer1.Controls("tabControl1"), System.Windows.Forms.Control).Controls("tabPage2")
+            Dim subtobject As System.Windows.Forms.Control = Me.EditMp3Writer1.Controls("tabControl1").Controls("tabPage2")
             CType(subtobject.Controls("comboBoxBitRate"), System.Windows.Forms.ComboBox).Text = m_BitRate
             subtobject = Nothing
 

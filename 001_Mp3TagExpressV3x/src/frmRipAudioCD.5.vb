@@ -58,7 +58,7 @@ Partial Public Class frmRipAudioCD
         ' The writer editor exposes no settings API here, so its child controls are looked up by
         ' name. Renaming "tabControl1", "tabPage2" or any control below them makes Item return
         ' Nothing and the CType calls fail.
-        Dim IncomingTab As Control = CType(EditMp3Writer1.Controls.Item("tabControl1").Controls.Item("tabPage2"), Control)
+        Dim IncomingTab As Control = EditMp3Writer1.Controls.Item("tabControl1").Controls.Item("tabPage2")
 
         ' The final MPEG version comes from the editor's text box and overrides the value read
         ' back from the dialog above.
@@ -99,7 +99,7 @@ Partial Public Class frmRipAudioCD
         If booIsFormInitializing = True Then Return
 
         m_BitRate = cboEasyBitRate.Text
-        Dim IncomingTab As Control = CType(EditMp3Writer1.Controls.Item("tabControl1").Controls.Item("tabPage2"), Control)
+        Dim IncomingTab As Control = EditMp3Writer1.Controls.Item("tabControl1").Controls.Item("tabPage2")
         CType(IncomingTab.Controls.Item("comboBoxBitRate"), ComboBox).Text = m_BitRate
         IncomingTab = Nothing
         EditMp3Writer1.DoApply()
