@@ -283,7 +283,7 @@ Partial Public Class frmMainForm
 
             ' Leaving the loop on cancel skips this step, so the bar stops short of its maximum.
             lngProgressValue += 1
-            ProgressBarMainForm.Value = CInt(lngProgressValue)
+            ProgressBarMainForm.Value = lngProgressValue
             System.Windows.Forms.Application.DoEvents()
 
         Next ' objItem in ListViewPlayList.SelectItems
