@@ -218,7 +218,7 @@ Partial Public Class frmMainForm
 
                         ' The path is wrapped in quotes so that a path with spaces reaches the
                         ' program as one argument.
-                        ShellandWait(GlbVars.GlbAppExecutionPath & "\GenPUID\genpuid.exe", Chr(34) & strFullFilePath & Chr(34))
+                        ShellandWait(GlbVars.GlbAppExecutionPath & "\GenPUID\genpuid.exe", vbQuote & strFullFilePath & vbQuote)
 
                         Thread.Sleep(1000)
 
