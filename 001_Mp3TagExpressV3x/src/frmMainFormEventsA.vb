@@ -203,8 +203,8 @@ Partial Public Class frmMainForm
             pbRightVU.Value = 0
             iCurrTrackPosition = 0
             lblTimePosition.Text = "0:00:00"
-            tbPlayFileSlider.Value = CInt(0)
-            tbPlayFileSlider.Maximum = CInt(0)
+            tbPlayFileSlider.Value = 0
+            tbPlayFileSlider.Maximum = 0
             strCurrPlayingFile = ""
         End If
 
