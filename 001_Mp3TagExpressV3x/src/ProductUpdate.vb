@@ -79,7 +79,7 @@ Module ProductUpdate
                 Exit Sub
             End If
             If Environment.OSVersion.Platform.ToString <> "Win32NT" Then
-                AppFunctions.DisplayAppMessage(900, False, "Wheat")
+                AppFunctions.DisplayAppMessage(APP_UPDATE_INSTRUCTIONS, False, "Wheat")
             End If
             DownloadProductUpdate()
         Else

@@ -553,7 +553,7 @@ Partial Public Class frmMainForm
 
 #Region "Private Sub mnuItmHelpUsingProduct_Click"
     Private Sub mnuItmHelpUsingProduct_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItmHelpUsingProduct.Click
-        DisplayAppMessage(2, False, "")
+        DisplayAppMessage(APP_MSG_USINGAPP, False, "")
     End Sub
 #End Region
 
