@@ -17,7 +17,6 @@ Public Class clsFSSearch
         Dim subfolder As DirectoryInfo
         Dim AFile As FileInfo
         Dim i As Int32
-        Dim colFiles As Collection = Nothing
 
         ' Only the top-level call lets the UI process messages.
         If booTopLevel Then System.Windows.Forms.Application.DoEvents()

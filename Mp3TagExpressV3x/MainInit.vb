@@ -77,7 +77,6 @@ Module MainInit
         End If
 
         'Set the Global Application Variables
-        GlbVars.GlbAppName = "MP3 Tag Express"
         GlbVars.GlbProductStamp = "MP3TE-3.4"
         GlbVars.GlbSoftwareInternalBuild = "3.4.0"
         GlbVars.GlbSoftwareInternalBuildDate = "02/22/2010"
