@@ -69,9 +69,8 @@ Public Class frmOverRideGenre
     End Sub
 
     Private Sub cboOverRideGenre_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboOverRideGenre.Leave
-        ' This follows the stored preference, which changes only on Save, not the checkbox's
-        ' current state.
-        If GlbAppVars.structPreferences.booCopyV1GenreToV2Genre = True Then txtV2Genre.Text = cboOverRideGenre.Text
+        ' This follows the checkbox's current state; the stored preference changes only on Save.
+        If chkCopyV1GenreToV2Genre.Checked = True Then txtV2Genre.Text = cboOverRideGenre.Text
     End Sub
 
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click

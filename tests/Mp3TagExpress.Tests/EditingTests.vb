@@ -90,6 +90,19 @@ Public Class EditingTests
                                       {Cell(r, "colTagArtist"), Cell(r, "colTagAlbum"), Cell(r, "colTagYear"), Cell(r, "colTagTitle"), Cell(r, "colTagGenre"), Cell(r, "colTagV2Genre"), Cell(r, "colStatus")})
                      Next
                      Assert.Equal({"Keep", "T3", "Unchanged"}, {Cell(Row(lv, "c.mp3"), "colTagArtist"), Cell(Row(lv, "c.mp3"), "colTagTitle"), Cell(Row(lv, "c.mp3"), "colStatus")})
+                     ' copying is now the saved choice; unticked in the dialog, leaving the genre box copies nothing
+                     SelectRows(lv, "c.mp3")
+                     Dim oldV2 As String = Cell(Row(lv, "c.mp3"), "colTagV2Genre")
+                     Using answers As New DialogAnswerer()
+                         answers.Answer("Change Genre", Sub(d)
+                                                            CType(GetField(d, "chkCopyV1GenreToV2Genre"), CheckBox).Checked = False
+                                                            Fill(d, "cboOverRideGenre", "Blues")
+                                                            d.ActiveControl = CType(GetField(d, "txtV2Genre"), Control)
+                                                            FindButton(d, "Save").PerformClick()
+                                                        End Sub)
+                         CallPrivate(f, "mnuContextChangeGenreTag_Click", f, EventArgs.Empty)
+                     End Using
+                     Assert.Equal({"Blues", oldV2}, {Cell(Row(lv, "c.mp3"), "colTagGenre"), Cell(Row(lv, "c.mp3"), "colTagV2Genre")})
                  End Sub)
     End Sub
 
