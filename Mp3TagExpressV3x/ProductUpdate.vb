@@ -47,8 +47,10 @@ Module ProductUpdate
                 clsAppForms.ProgressForm.Activate()
                 Exit Sub
             ElseIf Not Dlw Is Nothing Then
-                clsAppForms.ProgressForm.WindowState = FormWindowState.Normal
-                clsAppForms.ProgressForm.BringToFront()
+                If Not clsAppForms.ProgressForm Is Nothing Then
+                    clsAppForms.ProgressForm.WindowState = FormWindowState.Normal
+                    clsAppForms.ProgressForm.BringToFront()
+                End If
                 Exit Sub
             ElseIf Not clsAppForms.ProgressForm Is Nothing Then
                 If clsAppForms.ProgressForm.Visible = True Then
