@@ -18,12 +18,16 @@ Public Class StartTests
     Public Sub StartedFromAnotherFolderFindsProductInfoAndLicence()
         Ui.Run(Sub()
                    Environment.CurrentDirectory = TestEnv.Fresh()
+                   ' the application preference file names the user preference file
+                   Dim app As New IniFile(GlbVars.GlbApplicationDataSettings & "\" & Preferences.strAppPrefIniFile)
+                   app.WriteString("Application", "UserPrefIni", "Mine.ini")
                    Using answers As New DialogAnswerer()
                        answers.Press("Error:", "OK").Press("Missing RTF", "OK")
                        Dim f As frmMainForm = TestEnv.OpenMainForm(answers)
                        Try
                            Assert.Equal("MP3 Tag Express 3.4.0", f.Text)
                            Assert.DoesNotContain(answers.Seen, Function(s) s.Contains("Error:") OrElse s.Contains("Missing RTF"))
+                           Assert.Equal("Mine.ini", Preferences.strUserPrefIniFile)
                        Finally
                            TestEnv.CloseMainForm(f)
                        End Try
